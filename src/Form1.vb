@@ -1,0 +1,3 @@
+Partial Public Class Form1
+
+End Class

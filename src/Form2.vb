@@ -1,0 +1,3 @@
+Partial Public Class Form2
+
+End Class
