@@ -1021,6 +1021,118 @@ LOOPC:
         End Try
     End Sub
 
+    '■読み込み
+    'ファイル読み込み（SaveData と同じ順）
+    Public Sub LoadData()
+        Dim CX, I, J, D, H, N As Integer
+        Dim Ver As String = ""
+        OkF = False
+        If Not System.IO.File.Exists(FileName) Then
+            MsgOkE("ファイルが見つかりません。" & vbCrLf & FileName)
+            Exit Sub
+        End If
+        Try
+            srOpen(FileName)
+            'データバージョン番号の読み込み
+            srReadData(Ver)
+            If Ver <> "5.06" Then
+                srClose()
+                MsgOkE("このファイルは読み込めません（データのバージョンが違います）。" & vbCrLf & FileName)
+                Exit Sub
+            End If
+            '前のファイルのデータを消去
+            Array.Clear(KName, 0, KName.Length)
+            Array.Clear(CName, 0, CName.Length)
+            For J = 1 To MS
+                SName(J, 0) = ""
+            Next
+            Array.Clear(StudD, 0, StudD.Length)
+            Array.Clear(SenD, 0, SenD.Length)
+            Array.Clear(StudPat, 0, StudPat.Length)
+            Array.Clear(Pat, 0, Pat.Length)
+            Array.Clear(PatN, 0, PatN.Length)
+            Array.Clear(CPN, 0, CPN.Length)
+            Array.Clear(CSN, 0, CSN.Length)
+            Array.Clear(SortU, 0, SortU.Length)
+            Array.Clear(SortV, 0, SortV.Length)
+            ClearClass()
+            'ヘッダーの読み込み
+            srReadLine(HTitle)
+            'ソートリストの読み込み（NU、SortU()、SortV()）
+            srReadData(NU)
+            For J = 1 To NU
+                srReadData(SortU(J))
+                srReadData(SortV(J))
+            Next
+            '科目名、クラス名、項目名（NK、KName()、NC、CName()、NS、SName()）
+            srReadData(NK)
+            For J = 1 To NK
+                srReadLine(KName(J, 0))
+                srReadLine(KName(J, 1))
+            Next
+            srReadData(NC)
+            For J = 1 To NC
+                srReadLine(CName(J, 0))
+                srReadLine(CName(J, 1))
+            Next
+            srReadData(NS)
+            For J = 1 To NS
+                srReadLine(SName(J, 0))
+            Next
+            '生徒データ(NNow、StudD()、SenD()、NP、NX、Pat、PatN)
+            srReadData(NNow)
+            srReadData(N)
+            For I = 1 To NNow
+                For D = 1 To N
+                    srReadLine(StudD(I, D))
+                Next
+                For D = 1 To NS
+                    srReadData(SenD(I, D))
+                Next
+            Next
+            srReadData(NP)
+            srReadData(NX)
+            For D = 1 To NP
+                srReadData(Pat(D))
+                srReadData(PatN(D))
+            Next
+            'クラス情報(CPN()、CSN()、NB()、StudI())
+            For CX = 0 To NC
+                For D = 1 To NP
+                    srReadData(CPN(CX, D))
+                Next
+                For H = 0 To NS
+                    srReadData(CSN(1, CX, H))
+                    srReadData(CSN(2, CX, H))
+                    CSN(0, CX, H) = CSN(1, CX, H) + CSN(2, CX, H)
+                Next
+            Next
+            For CX = 1 To NC
+                srReadData(NB(CX))
+                For I = 1 To NB(CX)
+                    srReadData(StudI(CX, I))
+                Next
+                NB(0) = NB(0) + NB(CX)
+            Next
+            srClose()
+        Catch
+            srClose()
+            MsgOkE("ファイルを読み込めませんでした。" & vbCrLf & FileName)
+            Exit Sub
+        End Try
+        '保存されていないデータを計算する
+        CalcData()
+        If CSN(0, 0, 0) > 0 Then ArrangeData()
+        SetRSN()
+        CalcAve()
+        ' The trial's "no saving after the class division table" rule holds for loaded tables too.
+        MakedClassBF = NB(0) > 0
+        ResetDo()
+        WriteF = False
+        SetFileName()
+        OkF = True
+    End Sub
+
     '-------------------------------------------------------------------------------------------------------------
     '■データを計算する
     '-------------------------------------------------------------------------------------------------------------

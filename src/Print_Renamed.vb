@@ -692,4 +692,91 @@ exit1:  'Y方向罫線描画
         YL += PrintCharH
         PrinterObject.Graphics.DrawLine(Pen2, X0, YL, X1, YL)
     End Sub
+
+    '-------------------------------------------------------------------------------------
+    ' プリンターとページの設定、ヘッダー、文字の描画
+    '-------------------------------------------------------------------------------------
+    Dim PrintFont As Font
+
+    ''' <summary>
+    ''' Lists the installed printers and selects PrinterName (else the first).
+    ''' </summary>
+    Sub SetPrinterName(ByVal cmb As ComboBox)
+        cmb.Items.Clear()
+        For Each P As String In System.Drawing.Printing.PrinterSettings.InstalledPrinters
+            cmb.Items.Add(P)
+            If P = PrinterName Then cmb.SelectedIndex = cmb.Items.Count - 1
+        Next
+        If cmb.SelectedIndex < 0 And cmb.Items.Count > 0 Then cmb.SelectedIndex = 0
+    End Sub
+
+    ''' <summary>
+    ''' HText is the right-hand header: file name, date and time as the check boxes ask.
+    ''' </summary>
+    Sub GetHeader()
+        HText = ""
+        If HNameF Then HText = System.IO.Path.GetFileName(FileName & "")
+        If HDateF Then HText = Trim(HText & "  " & Format(Now, "yyyy/MM/dd"))
+        If HTimeF Then HText = Trim(HText & "  " & Format(Now, "HH:mm"))
+    End Sub
+
+    ''' <summary>
+    ''' PageSetting from PrinterName, PaperSize, Landscape and the margins in millimetres.
+    ''' </summary>
+    Sub SetPage()
+        PageSetting = New System.Drawing.Printing.PageSettings
+        PageSetting.PrinterSettings.PrinterName = PrinterName
+        PageSetting.PaperSize = PaperSize
+        PageSetting.Landscape = Landscape
+        ' Margins are in hundredths of an inch.
+        PageSetting.Margins = New System.Drawing.Printing.Margins(MarginLeftM * 100 / 25.4, MarginRightM * 100 / 25.4, MarginTopM * 100 / 25.4, MarginBottomM * 100 / 25.4)
+    End Sub
+
+    ''' <summary>
+    ''' The metrics of the page in PrinterObject, in its Graphics' units.
+    ''' </summary>
+    Sub SetPrint(ByVal PD As System.Drawing.Printing.PrintDocument, ByVal PreviewF As Boolean)
+        Dim G As Graphics = PrinterObject.Graphics
+        Dim R As RectangleF = PrinterObject.MarginBounds
+        ' A printer draws from the corner of its printable area; the preview from the paper's.
+        If Not PreviewF Then R.Offset(-PrinterObject.PageSettings.HardMarginX, -PrinterObject.PageSettings.HardMarginY)
+        PrintFont = New Font(PrinterFontName, PrinterFontSize)
+        ' The same measure as SetScreenFont: the advance of one half-width character.
+        PrintCharW = G.MeasureString("AA", PrintFont).Width - G.MeasureString("A", PrintFont).Width
+        PrintCharH = PrintFont.GetHeight(G)
+        MarginLeft = R.Left
+        MarginTop = R.Top
+        MarginRight = R.Right
+        MarginBottom = R.Bottom
+        TitleHeight = New Font(TitleFontName, TitleFontSize).GetHeight(G) + PrintCharH / 2
+        MarginHead = MarginTop + TitleHeight
+        PrintRowN = Int((MarginBottom - MarginHead) / PrintCharH) - 1
+        PrintColN = Int((MarginRight - MarginLeft) / PrintCharW)
+    End Sub
+
+    ''' <summary>
+    ''' The title at the left of the header, and HText with the page number at the right.
+    ''' </summary>
+    Sub PrintHeader()
+        Dim T As String = HText
+        If HPageF Then T = Trim(T & "  " & PageNo & "/" & PageN)
+        With PrinterObject.Graphics
+            If HTitleF Then .DrawString(HTitle, New Font(TitleFontName, TitleFontSize), Brushes.Black, MarginLeft, MarginTop)
+            .DrawString(T, PrintFont, Brushes.Black, MarginRight - .MeasureString(T, PrintFont).Width, MarginTop)
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Text at half-width column X and row Y of the table below the header.
+    ''' </summary>
+    Sub PrintOut(ByVal X As Integer, ByVal Y As Integer, ByVal Text As String)
+        PrinterObject.Graphics.DrawString(Text, PrintFont, Brushes.Black, MarginLeft + X * PrintCharW, MarginHead + Y * PrintCharH)
+    End Sub
+
+    ''' <summary>
+    ''' Text at page position X, Y.
+    ''' </summary>
+    Sub PrintG(ByVal X As Single, ByVal Y As Single, ByVal Text As String)
+        PrinterObject.Graphics.DrawString(Text, PrintFont, Brushes.Black, X, Y)
+    End Sub
 End Module

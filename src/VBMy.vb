@@ -147,6 +147,8 @@ Module VBMy
 	Public LineLeft As Integer
 	Public LineTop As Integer
 	Public CharTop As Integer
+	Public PrinterName As String ' プリンター名
+	Public PaperSize As System.Drawing.Printing.PaperSize ' 用紙サイズ
 	Public PrinterPaperSize As Integer
 	Public PrinterOrientation As Integer
 	Public PaperKind As String

@@ -1,0 +1,17 @@
+Option Strict Off
+Option Explicit On
+
+Module VBBan
+
+    ''' <summary>
+    ''' Shows what UnDo or ReDo changed: rows Row1 to Row2 when RowF, else the block.
+    ''' </summary>
+    Public Sub SetSelectDGV(ByVal dgv As DataGridView, ByVal Row1 As Integer, ByVal Col1 As Integer, ByVal Row2 As Integer, ByVal Col2 As Integer, ByVal RowF As Boolean)
+        If RowF Then
+            SetSelectRows(dgv, Row1, Row2)
+        Else
+            SetSelectCells(dgv, Row1, Col1, Row2, Col2)
+        End If
+    End Sub
+
+End Module
