@@ -111,11 +111,12 @@ Friend Class FormClassA
 	End Sub
 	
 	Private Sub VScroll1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles VScroll1.ValueChanged '垂直バー
-		DisplayTable()
+		' Mono raises ValueChanged while InitializeComponent sets Minimum, before the form is loaded.
+		If LoadF Then DisplayTable()
 	End Sub
 	
 	Private Sub HScroll1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles HScroll1.ValueChanged
-		DisplayTable()
+		If LoadF Then DisplayTable()
 	End Sub
 	
 	Private Sub Picture1_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Picture1.GotFocus

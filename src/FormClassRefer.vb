@@ -128,11 +128,11 @@ Friend Class FormClassRefer
     End Sub
 
     Private Sub VScroll1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VScroll1.ValueChanged
-        DisplayTable()
+        If LoadF Then DisplayTable()
     End Sub
 
     Private Sub HScroll1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HScroll1.ValueChanged
-        DisplayTable()
+        If LoadF Then DisplayTable()
     End Sub
 
     Private Sub Picture1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Picture1.GotFocus

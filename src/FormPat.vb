@@ -69,8 +69,9 @@ Friend Class FormPat
     '行が選択されたとき科目を更新
     Private Sub DataGridView1_CurrentCellChanged(ByVal sender As Object, ByVal e As EventArgs) Handles DataGridView1.CurrentCellChanged
         ' Grid rows start at 0 while patterns are numbered from 1, so row index + 1 is the pattern
-        ' number, as in the menu handlers too.
-        FormClassA.MarkSubject(DataGridView1.CurrentCell.RowIndex + 1)
+        ' number, as in the menu handlers too. Mono also raises this while the grid is filled and
+        ' while the closing window leaves FormMain, without a current cell.
+        If LoadF And DataGridView1.CurrentCell IsNot Nothing Then FormClassA.MarkSubject(DataGridView1.CurrentCell.RowIndex + 1)
     End Sub
 
     Private Sub DataGridView1_MouseDown(ByVal sender As Object, ByVal eventArgs As MouseEventArgs) Handles DataGridView1.MouseDown

@@ -8,9 +8,11 @@ Option Explicit On
 Friend Class FormPreview
 
     Dim PageN1 As Integer ' プレビューのページ数
+    Dim Controller As System.Drawing.Printing.PrintController ' 印刷に戻す PrintController
 
     Private Sub FormPreview_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         LoadForm(Me, Nothing)
+        Controller = PrintPreviewControl1.Document.PrintController
         PageN1 = 1
         PrintPreviewControl1.StartPage = 0
         cmbZoom.SelectedIndex = 0
@@ -19,6 +21,8 @@ Friend Class FormPreview
 
     Private Sub FormPreview_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         SaveForm(Me, Nothing)
+        ' Mono's preview leaves its own controller on the document, which would print nothing.
+        PrintPreviewControl1.Document.PrintController = Controller
         OkF = False
     End Sub
 

@@ -195,14 +195,15 @@ Friend Class FormPrintCond
             'PaperSizeオブジェクトがAdd()される
             Me.cmbPaperSize.Items.Add(itm)
             '登録されている用紙
-            If itm.Kind.ToString = PaperKind Then
+            ' CUPS reports most sizes with the kind Custom, so those are kept by their name.
+            If itm.Kind.ToString = PaperKind Or itm.PaperName = PaperKind Then
                 Me.cmbPaperSize.SelectedIndex = Me.cmbPaperSize.Items.Count - 1
             End If
         Next itm
         'リストに該当する用紙がない場合
         If Me.cmbPaperSize.SelectedIndex < 0 Then
-            ' If the saved kind is not in this printer's list, the first size is used.
-            Me.cmbPaperSize.SelectedIndex = 0
+            ' If the saved kind is not in this printer's list, the printer's default size is used.
+            Me.cmbPaperSize.SelectedIndex = Math.Max(0, Me.cmbPaperSize.FindStringExact(Me.PrintDocument1.PrinterSettings.DefaultPageSettings.PaperSize.PaperName))
         End If
 
     End Sub
@@ -488,6 +489,7 @@ Friend Class FormPrintCond
         ' This is the form that cmbPrinterName_SelectedIndexChanged matches the next time the
         ' dialog opens.
         PaperKind = PaperSize.Kind.ToString
+        If PaperSize.Kind = System.Drawing.Printing.PaperKind.Custom Then PaperKind = PaperSize.PaperName
 
         If optLand.Checked = True Then
             Landscape = True

@@ -415,10 +415,10 @@ Loop1:      Next nn
         If YN < 1 Then YN = 1
         YF = (NS - 1) \ YN + 1 '生徒グループ数（縦数)
         PageN = XF * YF 'ページ総数
-        XS = (PageNo - 1) Mod XF * XN + 1
+        XS = ((PageNo - 1) Mod XF) * XN + 1
         XN = XS + XN - 1
         If XN >= PB Then XN = PB
-        YS = (PageNo - 1) \ XF * YN + 1
+        YS = ((PageNo - 1) \ XF) * YN + 1
         YN = YS + YN - 1
         If YN >= NS Then YN = NS
         PrintHeader()
@@ -697,6 +697,7 @@ exit1:  'Y方向罫線描画
     ' プリンターとページの設定、ヘッダー、文字の描画
     '-------------------------------------------------------------------------------------
     Dim PrintFont As Font
+    Dim PrintK As Single ' 文字の位置の単位の換算
 
     ''' <summary>
     ''' Lists the installed printers and selects PrinterName (else the first).
@@ -740,6 +741,10 @@ exit1:  'Y方向罫線描画
         Dim R As RectangleF = PrinterObject.MarginBounds
         ' A printer draws from the corner of its printable area; the preview from the paper's.
         If Not PreviewF Then R.Offset(-PrinterObject.PageSettings.HardMarginX, -PrinterObject.PageSettings.HardMarginY)
+        ' Mono's printer graphics place text in points; lines and measures are in hundredths of an
+        ' inch.
+        PrintK = 1
+        If Not PreviewF And Type.GetType("Mono.Runtime") IsNot Nothing Then PrintK = 0.72F
         PrintFont = New Font(PrinterFontName, PrinterFontSize)
         ' The same measure as SetScreenFont: the advance of one half-width character.
         PrintCharW = G.MeasureString("AA", PrintFont).Width - G.MeasureString("A", PrintFont).Width
@@ -761,22 +766,23 @@ exit1:  'Y方向罫線描画
         Dim T As String = HText
         If HPageF Then T = Trim(T & "  " & PageNo & "/" & PageN)
         With PrinterObject.Graphics
-            If HTitleF Then .DrawString(HTitle, New Font(TitleFontName, TitleFontSize), Brushes.Black, MarginLeft, MarginTop)
-            .DrawString(T, PrintFont, Brushes.Black, MarginRight - .MeasureString(T, PrintFont).Width, MarginTop)
+            If HTitleF Then .DrawString(HTitle, New Font(TitleFontName, TitleFontSize), Brushes.Black, PrintK * MarginLeft, PrintK * MarginTop)
+            .DrawString(T, PrintFont, Brushes.Black, PrintK * (MarginRight - .MeasureString(T, PrintFont).Width), PrintK * MarginTop)
         End With
     End Sub
 
     ''' <summary>
-    ''' Text at half-width column X and row Y of the table below the header.
+    ''' Text at half-width column X and row Y of the table below the header: row Y fills the band
+    ''' that DrawFrameA and DrawFrameB rule from GYH.
     ''' </summary>
     Sub PrintOut(ByVal X As Integer, ByVal Y As Integer, ByVal Text As String)
-        PrinterObject.Graphics.DrawString(Text, PrintFont, Brushes.Black, MarginLeft + X * PrintCharW, MarginHead + Y * PrintCharH)
+        PrinterObject.Graphics.DrawString(Text, PrintFont, Brushes.Black, PrintK * (MarginLeft + X * PrintCharW), PrintK * (GYH + (Y - 1) * PrintCharH))
     End Sub
 
     ''' <summary>
     ''' Text at page position X, Y.
     ''' </summary>
     Sub PrintG(ByVal X As Single, ByVal Y As Single, ByVal Text As String)
-        PrinterObject.Graphics.DrawString(Text, PrintFont, Brushes.Black, X, Y)
+        PrinterObject.Graphics.DrawString(Text, PrintFont, Brushes.Black, PrintK * X, PrintK * Y)
     End Sub
 End Module

@@ -1,0 +1,155 @@
+Option Strict Off
+
+''' <summary>J13 to J19: the class composition table and its pattern window.</summary>
+Public Class ClassATests
+
+    ''' <summary>Opens Sample.csd and shows the class composition table at class C, subject S.</summary>
+    Private Shared Sub ShowClassA(Optional ByVal C As Integer = 1, Optional ByVal S As Integer = 1)
+        Start()
+        Run(Sub()
+                Choose(Main.mnuClassA)
+                Forms.FormClassA.ColP = C
+                Forms.FormClassA.RowP = S
+            End Sub)
+    End Sub
+
+    <Fact> Sub ShowsTableAndPatternList()
+        ShowClassA()
+        Run(Sub()
+                Assert.True(Forms.FormClassA.Visible And Forms.FormPat.Visible)
+                ' Every student of Sample.csd chose a subject and each has their own pattern.
+                Assert.Equal(12, RSN(0, 0))
+                Assert.Equal(NP, Forms.FormPat.DataGridView1.RowCount)
+                Assert.Equal(4, RSN(0, 1))
+                Assert.Equal(2, RSN(1, 1))
+                Assert.Equal("  2", Forms.FormPat.DataGridView1.Rows(0).Cells(0).Value)
+            End Sub)
+    End Sub
+
+    <Fact> Sub AssignAndWithdrawSubjectRowThenUndo()
+        ShowClassA(1, 1)
+        Run(Sub()
+                Forms.FormClassA.mnuDownBoy.PerformClick()
+                Assert.Equal(2, CSN(0, 1, 1))
+                Assert.Equal(0, CSN(2, 1, 1))
+                Assert.Equal(2, RSN(2, 1))
+                Forms.FormClassA.mnuDownAll.PerformClick()
+                Assert.Equal(4, CSN(0, 1, 1))
+                Assert.Equal(0, RSN(0, 1))
+                Forms.FormClassA.mnuUpGirl.PerformClick()
+                Assert.Equal(2, CSN(0, 1, 1))
+                Assert.Equal(2, RSN(2, 1))
+                Choose(Main.mnuUnDo)
+                Assert.Equal(4, CSN(0, 1, 1))
+                Choose(Main.mnuUnDo)
+                Choose(Main.mnuUnDo)
+                Assert.Equal(0, CSN(0, 0, 0))
+                Assert.Equal(12, RSN(0, 0))
+                Choose(Main.mnuReDo)
+                Assert.Equal(2, CSN(1, 1, 1))
+            End Sub)
+    End Sub
+
+    <Fact> Sub PatternAssignAndWithdrawAskHowMany()
+        ShowClassA(2, 1)
+        Run(Sub()
+                ' Pattern 1 is the boys' pattern with the most students.
+                Dim T As Integer = 1
+                Dim N As Integer = PatN(T)
+                Assert.True(N >= 1)
+                Forms.FormPat.DataGridView1.CurrentCell = Forms.FormPat.DataGridView1.Rows(T - 1).Cells(0)
+            End Sub)
+        Run(Sub() Forms.FormPat.pumPatDown.PerformClick(), TypeIn("1"))
+        Run(Sub()
+                Assert.Equal(1, CPN(2, 1))
+                Assert.Equal(PatN(1) + 1, CPN(2, 1) + PatN(1))
+                Assert.Equal(1, CSN(0, 2, 0))
+                Assert.Equal(11, RSN(0, 0))
+                Assert.Contains("(  1)", CStr(Forms.FormPat.DataGridView1.Rows(0).Cells(0).Value))
+            End Sub)
+        Run(Sub() Forms.FormClassA.pumPatUp.PerformClick(), TypeIn("1"))
+        Run(Sub()
+                Assert.Equal(0, CPN(2, 1))
+                Assert.Equal(0, CSN(0, 2, 0))
+                Choose(Main.mnuUnDo)
+                Assert.Equal(1, CPN(2, 1))
+                Assert.Equal(11, RSN(0, 0))
+            End Sub)
+    End Sub
+
+    <Fact> Sub PatternNumberAboveRemainingIsRefused()
+        ShowClassA(1, 1)
+        Run(Sub() Forms.FormClassA.pumPatDown.PerformClick(), TypeIn("99"), Press(DialogResult.OK), Press(DialogResult.Cancel))
+        Assert.Contains("1 から ", Messages(0))
+        Run(Sub()
+                Assert.Equal(0, CSN(0, 0, 0))
+                Assert.Equal(12, RSN(0, 0))
+            End Sub)
+    End Sub
+
+    <Fact> Sub MarkAndSwapClasses()
+        ShowClassA(1, 1)
+        Run(Sub()
+                Forms.FormClassA.mnuDownAll.PerformClick()
+                Forms.FormClassA.pumClassPos.PerformClick()
+                Assert.Equal(1, ACol)
+                Forms.FormClassA.pumClassPosClear.PerformClick()
+                Assert.Equal(0, ACol)
+                Forms.FormClassA.pumClassPos.PerformClick()
+                Forms.FormClassA.ColP = 3
+                Forms.FormClassA.pumClassSwap.PerformClick()
+                Assert.Equal(0, ACol)
+                Assert.Equal(0, CSN(0, 1, 1))
+                Assert.Equal(4, CSN(0, 3, 1))
+                Choose(Main.mnuUnDo)
+                Assert.Equal(4, CSN(0, 1, 1))
+            End Sub)
+    End Sub
+
+    <Fact> Sub AutoMakeAssignsEveryStudentEvenly()
+        ShowClassA()
+        Run(Sub() Choose(Main.mnuMakeAuto))
+        Run(Sub()
+                Assert.Equal(12, CSN(0, 0, 0))
+                Assert.Equal(0, RSN(0, 0))
+                For C = 1 To NC
+                    Assert.Equal(4, CSN(0, C, 0))
+                    Assert.Equal(CSN(1, C, 0) + CSN(2, C, 0), CSN(0, C, 0))
+                Next
+                Assert.True(Forms.FormClassA.Visible)
+                Assert.True(WriteF)
+            End Sub)
+    End Sub
+
+    <Fact> Sub ResetClearsTheTableAfterAskingToSave()
+        ShowClassA()
+        Run(Sub() Choose(Main.mnuMakeAuto))
+        Run(Sub() Choose(Main.mnuMakeNew), Press(DialogResult.Cancel))
+        Run(Sub() Assert.Equal(12, CSN(0, 0, 0)))
+        Run(Sub() Choose(Main.mnuMakeNew), Press(DialogResult.No))
+        Run(Sub()
+                Assert.Equal(0, CSN(0, 0, 0))
+                Assert.Equal(0, NP)
+                Assert.False(Forms.FormClassA.Visible)
+                Main.MenuView.ShowDropDown()
+                Main.MenuView.HideDropDown()
+                Assert.False(Main.mnuClassB.Enabled)
+            End Sub)
+    End Sub
+
+    <Fact> Sub RebuildCountsTheClassDivisionTable()
+        ClassBTests.MakeClassB()
+        Run(Sub()
+                ' Move student 1 of class 1 to the end of class 2, then rebuild the counts.
+                MoveStd(1, 1, 2, NB(2) + 1)
+                Choose(Main.mnuRemake)
+            End Sub, Press(DialogResult.No))
+        Run(Sub()
+                Assert.Equal(NB(1), CSN(0, 1, 0))
+                Assert.Equal(NB(2), CSN(0, 2, 0))
+                Assert.Equal(12, CSN(0, 0, 0))
+                Assert.True(Forms.FormClassA.Visible)
+            End Sub)
+    End Sub
+
+End Class

@@ -1,0 +1,194 @@
+Option Strict Off
+
+''' <summary>J7 to J12: the data windows, their edits, undo and 表コピー.</summary>
+Public Class DataTests
+
+    ''' <summary>Opens Sample.csd and shows data window N (1 旧クラス名 ... 4 生徒データ).</summary>
+    Private Shared Function ShowData(ByVal N As Integer) As FormData
+        Start()
+        Run(Sub() Choose(New ToolStripMenuItem() {Nothing, Main.mnuOldClass, Main.mnuNewClass, Main.mnuSubject, Main.mnuStudent}(N)))
+        Return FormDataA(N)
+    End Function
+
+    Private Shared Function Cell(ByVal F As FormData, ByVal R As Integer, ByVal C As Integer) As String
+        Return CStr(F.DataGridView1.Rows(R - 1).Cells(C - 1).Value)
+    End Function
+
+    <Fact> Sub TypingEnterAndEscapeInACell()
+        Dim F As FormData = ShowData(1)
+        Run(Sub()
+                Dim G = F.DataGridView1
+                Assert.Equal(1, ActiveFormDataNo)
+                Choose(Main.mnuKeyRight)
+                G.CurrentCell = G.Rows(3).Cells(0)
+                Fire(F, "DataGridView1_KeyPress", G, New KeyPressEventArgs("1"c))
+                Assert.True(F.Text1.Visible And TextF)
+                F.Text1.Text = "1年4組"
+                Fire(F, "Text1_KeyDown", F.Text1, New KeyEventArgs(Keys.Return))
+                Assert.Equal("1年4組", Cell(F, 4, 1))
+                ' The editor moved right and is open on the next cell.
+                Assert.Equal(1, G.CurrentCell.ColumnIndex)
+                Assert.True(TextF)
+                F.Text1.Text = "14"
+                Fire(F, "Text1_KeyDown", F.Text1, New KeyEventArgs(Keys.Return))
+                Assert.Equal("14", Cell(F, 4, 2))
+                ' At the end of a row it goes on at column 1 of the next row.
+                Assert.Equal(4, G.CurrentCell.RowIndex)
+                Assert.Equal(0, G.CurrentCell.ColumnIndex)
+                F.Text1.Text = "cancelled"
+                Fire(F, "Text1_KeyDown", F.Text1, New KeyEventArgs(Keys.Escape))
+                Assert.False(TextF Or F.Text1.Visible)
+                Assert.Equal("", Cell(F, 5, 1))
+                ' Down, by double-click.
+                Choose(Main.mnuKeyDown)
+                Fire(F, "DataGridView1_CellDoubleClick", G, New DataGridViewCellEventArgs(0, 0))
+                Assert.Equal("1年1組", F.Text1.Text)
+                F.Text1.Text = "1年A組"
+                Fire(F, "Text1_KeyDown", F.Text1, New KeyEventArgs(Keys.Return))
+                Assert.Equal(1, G.CurrentCell.RowIndex)
+                Fire(F, "Text1_KeyDown", F.Text1, New KeyEventArgs(Keys.Escape))
+                Choose(Main.mnuKeyStop)
+                ' Opening a menu stores the grid.
+                Main.MenuFile.ShowDropDown()
+                Main.MenuFile.HideDropDown()
+                Assert.Equal(4, NK)
+                Assert.Equal("1年A組", KName(1, 0))
+                Assert.Equal("14", KName(4, 1))
+                Assert.True(WriteF)
+            End Sub)
+    End Sub
+
+    <Fact> Sub BlockEditsAndTheirUndo()
+        Dim F As FormData = ShowData(1)
+        Run(Sub()
+                Dim G = F.DataGridView1
+                ' Copy rows 1 and 2 and paste them at row 5.
+                SetSelectCells(G, 1, 1, 2, 2)
+                Choose(Main.mnuCopy)
+                Assert.Equal("1年1組" & vbTab & "11" & vbCrLf & "1年2組" & vbTab & "12" & vbCrLf, Clipboard.GetText())
+                G.CurrentCell = G.Rows(4).Cells(0)
+                Choose(Main.mnuPaste)
+                Assert.Equal("1年2組", Cell(F, 6, 1))
+                Assert.Equal("12", Cell(F, 6, 2))
+                ' Append row 3 to the clipboard.
+                SetSelectCells(G, 3, 1, 3, 2)
+                Choose(Main.mnuAppend)
+                Assert.EndsWith("1年3組" & vbTab & "13" & vbCrLf, Clipboard.GetText())
+                ' Copy row 1 down to rows 2 and 3, then undo it.
+                SetSelectCells(G, 1, 1, 3, 1)
+                Choose(Main.mnuDuplicate)
+                Assert.Equal("1年1組", Cell(F, 3, 1))
+                Choose(Main.mnuUnDo)
+                Assert.Equal("1年3組", Cell(F, 3, 1))
+                ' Cut rows 5 and 6 and delete row 1, then undo and redo the delete.
+                SetSelectCells(G, 5, 1, 6, 2)
+                Choose(Main.mnuCut)
+                Assert.Equal("", Cell(F, 6, 1))
+                Assert.Equal("1年1組" & vbTab & "11" & vbCrLf & "1年2組" & vbTab & "12" & vbCrLf, Clipboard.GetText())
+                SetSelectCells(G, 1, 1, 1, 2)
+                Choose(Main.mnuDelete)
+                Assert.Equal("", Cell(F, 1, 1))
+                Main.tsbUnDo.PerformClick()
+                Assert.Equal("1年1組", Cell(F, 1, 1))
+                Main.tsbReDo.PerformClick()
+                Assert.Equal("", Cell(F, 1, 2))
+            End Sub)
+    End Sub
+
+    <Fact> Sub PasteFillsTheSelectionFromANarrowerClip()
+        Dim F As FormData = ShowData(1)
+        Run(Sub()
+                Dim G = F.DataGridView1
+                Clipboard.SetText("A" & vbLf & "B")
+                ' Rows 5 to 8 by 2 columns: the two lines repeat and the second column is blank.
+                SetSelectCells(G, 5, 1, 8, 2)
+                Choose(Main.mnuPaste)
+                Assert.Equal("A,,B,,A,,B,", String.Join(",", New String() {Cell(F, 5, 1), Cell(F, 5, 2), Cell(F, 6, 1), Cell(F, 6, 2), Cell(F, 7, 1), Cell(F, 7, 2), Cell(F, 8, 1), Cell(F, 8, 2)}))
+                Choose(Main.mnuUnDo)
+                Assert.Equal("", Cell(F, 5, 1))
+                ' A clip wider than one selected cell grows the paste to its size.
+                Clipboard.SetText("X" & vbTab & "Y" & vbTab & "Z")
+                G.CurrentCell = G.Rows(19).Cells(1)
+                Choose(Main.mnuPaste)
+                Assert.Equal("X", Cell(F, 20, 2))
+            End Sub)
+    End Sub
+
+    <Fact> Sub RowEditsShiftTheRows()
+        Dim F As FormData = ShowData(1)
+        Run(Sub()
+                Dim G = F.DataGridView1
+                SetSelectRows(G, 1, 1)
+                Choose(Main.mnuLineCut)
+                Assert.Equal("1年2組", Cell(F, 1, 1))
+                Assert.Equal("1年1組" & vbTab & "11" & vbCrLf, Clipboard.GetText())
+                SetSelectRows(G, 3, 3)
+                Choose(Main.mnuLinePaste)
+                Assert.Equal("1年1組", Cell(F, 3, 1))
+                Assert.Equal("", Cell(F, 4, 1))
+                Choose(Main.mnuUnDo)
+                Assert.Equal("", Cell(F, 3, 1))
+                ' 行順次挿入 takes one line of the clip a row and keeps the rest.
+                Clipboard.SetText("P" & vbTab & "1" & vbCrLf & "Q" & vbTab & "2" & vbCrLf)
+                SetSelectRows(G, 1, 1)
+                Choose(Main.mnuLineOrder)
+                Assert.Equal("P", Cell(F, 1, 1))
+                Assert.Equal("1年2組", Cell(F, 2, 1))
+                Assert.Equal("Q" & vbTab & "2" & vbCrLf, Clipboard.GetText())
+                SetSelectRows(G, 2, 3)
+                Choose(Main.mnuLineInsert)
+                Assert.Equal("", Cell(F, 2, 1))
+                Assert.Equal("1年2組", Cell(F, 4, 1))
+                SetSelectRows(G, 1, 3)
+                Choose(Main.mnuLineDelete)
+                Assert.Equal("1年2組", Cell(F, 1, 1))
+                Assert.Equal("1年3組", Cell(F, 2, 1))
+            End Sub)
+    End Sub
+
+    <Fact> Sub RowInsertWithoutRoomIsRefused()
+        Dim F As FormData = ShowData(2)
+        Run(Sub()
+                Dim G = F.DataGridView1
+                G.Rows(19).Cells(0).Value = "last"
+                SetSelectRows(G, 1, 1)
+            End Sub)
+        Run(Sub() Choose(Main.mnuLineInsert), Press(DialogResult.OK))
+        Assert.Equal("挿入のためのスペースが足りません。", Messages(0))
+        Run(Sub()
+                Assert.Equal("2年1組", Cell(F, 1, 1))
+                Assert.Equal("last", Cell(F, 20, 1))
+            End Sub)
+    End Sub
+
+    <Fact> Sub ArrangeNameLinesUpFamilyAndGivenNames()
+        Dim F As FormData = ShowData(4)
+        Run(Sub()
+                Dim G = F.DataGridView1
+                SetSelectCells(G, 1, 2, 3, 2)
+                Choose(Main.mnuArrangeName)
+                Assert.Equal("青　木　健　太", Cell(F, 1, 2))
+                Assert.Equal("上　田　　　翔", Cell(F, 3, 2))
+                Choose(Main.mnuUnDo)
+                Assert.Equal("青木　健太", Cell(F, 1, 2))
+            End Sub)
+    End Sub
+
+    <Fact> Sub TableCopyFromDataAndClassTables()
+        Dim F As FormData = ShowData(3)
+        Run(Sub()
+                Choose(Main.mnuClip)
+                Assert.Equal("NO" & vbTab & "科目" & vbCrLf & "1" & vbTab & "音楽" & vbCrLf & "2" & vbTab & "美術" & vbCrLf & "3" & vbTab & "書道" & vbCrLf & "4" & vbTab & "情報" & vbCrLf, Clipboard.GetText())
+                Choose(Main.mnuClassA)
+                Choose(Main.mnuClip)
+                Assert.StartsWith(vbTab & "2年1組" & vbTab & "2年2組" & vbTab & "2年3組" & vbTab & "合計" & vbCrLf & "音楽", Clipboard.GetText())
+            End Sub)
+        ClassBTests.MakeClassB()
+        Run(Sub()
+                Main.MenuEdit.ShowDropDown()
+                Main.MenuEdit.HideDropDown()
+                Assert.False(Main.mnuClip.Enabled)
+            End Sub)
+    End Sub
+
+End Class
