@@ -57,6 +57,15 @@ Public Class ClassBTests
         Run(Sub() Assert.Equal(11, NB(0)))
     End Sub
 
+    ''' <summary>A right click at class C, slot R, then the menu item chosen.</summary>
+    Private Shared Sub Pick(ByVal C As Integer, ByVal R As Integer, ByVal Item As ToolStripMenuItem)
+        Dim B = Forms.FormClassB
+        B.ColP = C : B.RowP = R
+        CallPrivate(B, "PopUpMenuStud")
+        Assert.True(Item.Enabled And Item.Available, Item.Text & " is off")
+        Item.PerformClick()
+    End Sub
+
     <Fact> Sub EditsAndTheirUndo()
         MakeClassB()
         Run(Sub()
@@ -64,44 +73,37 @@ Public Class ClassBTests
                 Dim First As Integer = StudI(1, 1)
                 Dim Second As Integer = StudI(2, 2)
                 Dim Ave As Integer = CH(1)
-                B.ColP = 1 : B.RowP = 1
-                B.pumStudDelete.PerformClick()
+                Pick(1, 1, B.pumStudDelete)
                 Assert.Equal(3, NB(1))
                 Assert.Equal(11, NB(0))
-                CallPrivate(B, "PopUpMenuStud")
+                Pick(1, 1, B.pumStudInsert)
                 Assert.Equal(1, B.pumStudInsert.DropDownItems.Count)
                 B.pumStudInsert.DropDownItems(0).PerformClick()
                 Assert.Equal(First, StudI(1, 1))
                 Assert.Equal(Ave, CH(1))
                 ' Mark (1, 1), swap it with (2, 2), then undo.
-                B.pumStudPos.PerformClick()
-                B.ColP = 2 : B.RowP = 2
-                B.pumStudSwap.PerformClick()
+                Pick(1, 1, B.pumStudPos)
+                Pick(2, 2, B.pumStudSwap)
                 Assert.Equal(Second, StudI(1, 1))
                 Assert.Equal(First, StudI(2, 2))
                 Choose(Main.mnuUnDo)
                 Assert.Equal(First, StudI(1, 1))
                 ' Move (1, 1) to the end of class 2, then undo.
-                B.ColP = 1 : B.RowP = 1
-                B.pumStudPos.PerformClick()
-                B.ColP = 2 : B.RowP = 5
-                B.pumStudMove.PerformClick()
+                Pick(1, 1, B.pumStudPos)
+                Pick(2, 5, B.pumStudMove)
                 Assert.Equal(3, NB(1))
                 Assert.Equal(First, StudI(2, 5))
                 Choose(Main.mnuUnDo)
                 Assert.Equal(First, StudI(1, 1))
                 Assert.Equal(4, NB(2))
                 ' Swap classes 1 and 3.
-                B.ColP = 1 : B.RowP = 1
-                B.pumStudPos.PerformClick()
-                B.ColP = 3
-                B.pumStudSwapC.PerformClick()
+                Pick(1, 1, B.pumStudPos)
+                Pick(3, 1, B.pumStudSwapC)
                 Assert.Equal(First, StudI(3, 1))
                 Choose(Main.mnuUnDo)
                 Assert.Equal(First, StudI(1, 1))
                 ' Fix from the menu, unfix by double-click, then undo the unfix.
-                B.ColP = 1 : B.RowP = 1
-                B.pumStudFix.PerformClick()
+                Pick(1, 1, B.pumStudFix)
                 Assert.Equal(First + FixBase, StudI(1, 1))
                 Fire(B, "Picture1_DoubleClick", B.Picture1, EventArgs.Empty)
                 Assert.Equal(First, StudI(1, 1))

@@ -6,7 +6,11 @@ Public Class DataTests
     ''' <summary>Opens Sample.csd and shows data window N (1 旧クラス名 ... 4 生徒データ).</summary>
     Private Shared Function ShowData(ByVal N As Integer) As FormData
         Start()
-        Run(Sub() Choose(New ToolStripMenuItem() {Nothing, Main.mnuOldClass, Main.mnuNewClass, Main.mnuSubject, Main.mnuStudent}(N)))
+        Run(Sub()
+                Choose(New ToolStripMenuItem() {Nothing, Main.mnuOldClass, Main.mnuNewClass, Main.mnuSubject, Main.mnuStudent}(N))
+                ' As a click in the window activates it.
+                Fire(FormDataA(N), "FormData_Activated", FormDataA(N), EventArgs.Empty)
+            End Sub)
         Return FormDataA(N)
     End Function
 

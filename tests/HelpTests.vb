@@ -56,10 +56,8 @@ Public Class HelpTests
                 Assert.False(RightUserF Or UsableA)
                 Assert.Equal(TrialName, UserName)
                 Assert.Equal("", GetSetting(ProjectName, "User", "Name", ""))
-                Main.MenuHelp.ShowDropDown()
-                Main.MenuHelp.HideDropDown()
-                Assert.True(Main.mnuHelpResist.Visible)
-                Assert.False(Main.mnuHelpRemove.Visible)
+                Assert.True(Main.mnuHelpResist.Available)
+                Assert.False(Main.mnuHelpRemove.Available)
             End Sub)
     End Sub
 
