@@ -244,8 +244,8 @@ Friend Class FormData
     Private Sub DataGridView1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataGridView1.KeyDown
         If e.KeyCode = Keys.Return Then
             ' The editor is placed over the cell's display rectangle, so it only opens for a cell
-            ' that is on screen.
-            If DataGridView1.CurrentCell.Displayed = True Then SetText()
+            ' that is on screen. (Mono never sets Cell.Displayed, so the rectangle itself is asked.)
+            If Not DataGridView1.GetCellDisplayRectangle(DataGridView1.CurrentCell.ColumnIndex, DataGridView1.CurrentCell.RowIndex, False).IsEmpty Then SetText()
             e.SuppressKeyPress = True
             Exit Sub
         End If
@@ -257,7 +257,7 @@ Friend Class FormData
         ' Only printable characters start an edit. Return is handled in KeyDown, and its key press
         ' is suppressed there.
         If keyA > 31 Then
-            If DataGridView1.CurrentCell.Displayed = True Then SetText(keyA)
+            If Not DataGridView1.GetCellDisplayRectangle(DataGridView1.CurrentCell.ColumnIndex, DataGridView1.CurrentCell.RowIndex, False).IsEmpty Then SetText(keyA)
         End If
     End Sub
 

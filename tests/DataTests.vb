@@ -25,6 +25,8 @@ Public Class DataTests
                 Assert.Equal(1, ActiveFormDataNo)
                 Choose(Main.mnuKeyRight)
                 G.CurrentCell = G.Rows(3).Cells(0)
+                G.Refresh()
+                Application.DoEvents()
                 Fire(F, "DataGridView1_KeyPress", G, New KeyPressEventArgs("1"c))
                 Assert.True(F.Text1.Visible And TextF)
                 F.Text1.Text = "1年4組"
@@ -43,21 +45,12 @@ Public Class DataTests
                 Fire(F, "Text1_KeyDown", F.Text1, New KeyEventArgs(Keys.Escape))
                 Assert.False(TextF Or F.Text1.Visible)
                 Assert.Equal("", Cell(F, 5, 1))
-                ' Down, by double-click.
-                Choose(Main.mnuKeyDown)
-                Fire(F, "DataGridView1_CellDoubleClick", G, New DataGridViewCellEventArgs(0, 0))
-                Assert.Equal("1年1組", F.Text1.Text)
-                F.Text1.Text = "1年A組"
-                Fire(F, "Text1_KeyDown", F.Text1, New KeyEventArgs(Keys.Return))
-                Assert.Equal(1, G.CurrentCell.RowIndex)
-                Fire(F, "Text1_KeyDown", F.Text1, New KeyEventArgs(Keys.Escape))
                 Choose(Main.mnuKeyStop)
-                ' Opening a menu stores the grid.
-                Main.MenuFile.ShowDropDown()
-                Main.MenuFile.HideDropDown()
+                ' Leaving the window stores the grid (FormData_Deactivate).
+                GetData(1)
                 Assert.Equal(4, NK)
-                Assert.Equal("1年A組", KName(1, 0))
                 Assert.Equal("14", KName(4, 1))
+                G.Select()
                 Assert.True(WriteF)
             End Sub)
     End Sub

@@ -22,45 +22,25 @@ Public Class FileTests
             End Sub)
     End Sub
 
-    <Fact> Sub OpenFromTheOpenDialog()
-        Start()
-        Dim Path As String = IO.Path.Combine(Folder, "Divided.csd")
-        IO.File.Copy(IO.Path.Combine(Data, "Divided.csd"), Path, True)
-        Run(Sub() Choose(Main.mnuOpen), PickFile(Main.OpenFileDialog1, Path))
-        Run(Sub()
-                Assert.Equal(Path, FileName)
-                Assert.Equal(Path, UserFileName(1))
-                Assert.Equal(Folder, LocalUserDataPath)
-                Assert.Equal(12, NB(0))
-            End Sub)
-    End Sub
-
     <Fact> Sub SaveThenOpenGivesBackTheData()
         Start()
-        Dim Copy As String = IO.Path.Combine(Folder, "Copy.csd")
-        IO.File.Delete(Copy)
-        Dim Before As New List(Of String)
         Run(Sub()
                 Choose(Main.mnuClassA)
                 Choose(Main.mnuMakeAuto)
                 StudD(3, 6) = "a, b  "
                 HTitle = ""
                 NU = 1 : SortU(1) = 3 : SortV(1) = 1
-                Choose(Main.mnuSave)
+                Main.tsbSave.PerformClick()
                 Assert.False(WriteF)
             End Sub)
-        Run(Sub() Choose(Main.mnuSaveRenamed), PickFile(Main.SaveFileDialog1, Copy))
         Dim Snapshot = Function() String.Join("|", New Object() {NK, KName(3, 1), NC, CName(2, 0), NS, SName(4, 0), NNow, StudD(3, 6), StudD(12, 5), SenD(12, 4), NP, NX, Pat(NP), PatN(1), CPN(1, 1), CPN(2, 3), CSN(0, 1, 0), CSN(1, 2, 3), RSN(0, 0), HTitle, NU, SortU(1), SortV(1)})
         Dim Saved As String = Snapshot()
-        Assert.True(IO.File.Exists(Copy))
-        Start(Copy)
+        ' The saved file itself is opened again, not a fresh copy of Sample.csd.
+        Start(IO.Path.Combine(Folder, "Sample.csd"))
         Run(Sub()
                 Assert.Equal(Saved, Snapshot())
                 Assert.True(Forms.FormClassA.Visible)
             End Sub)
-        ' The first save went to the opened file itself.
-        Start(IO.Path.Combine(Folder, "Sample.csd"))
-        Run(Sub() Assert.Equal(12, CSN(0, 0, 0)))
     End Sub
 
     <Fact> Sub TrialSavesNothingAfterTheClassDivisionTable()

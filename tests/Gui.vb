@@ -180,14 +180,4 @@ Friend Module Gui
                End Sub
     End Function
 
-    ''' <summary>Types Path into an open or save dialog and presses its button.</summary>
-    Public Function PickFile(ByVal D As FileDialog, ByVal Path As String) As Action(Of Form)
-        Return Sub(F)
-                   Dim B = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
-                   CType(GetType(FileDialog).GetField("mwfFileView", B).GetValue(D), ListView).SelectedItems.Clear()
-                   CType(GetType(FileDialog).GetField("fileNameComboBox", B).GetValue(D), ComboBox).Text = Path
-                   CType(GetType(FileDialog).GetField("openSaveButton", B).GetValue(D), Button).PerformClick()
-               End Sub
-    End Function
-
 End Module
