@@ -1363,12 +1363,14 @@ LOOPEND:
     'クラス分け後のデータからクラスAの人数を作り直す
     Public Sub ReMakeClassA()
         Dim CX, I, IX, IZ, H, I1, I2 As Integer
-        ' Only CSN is rebuilt from the class lists; CPN, PatN and RSN are left as they are.
+        ' CSN and CPN are rebuilt from the class lists, then ArrangeData gives PatN and RSN.
         Array.Clear(CSN, 0, CSN.Length)
+        Array.Clear(CPN, 0, CPN.Length)
         For CX = 1 To NC
             For I = 1 To NB(CX)
                 IX = StudI(CX, I) Mod 10000
                 IZ = StudPat(IX)
+                CPN(CX, IZ) = CPN(CX, IZ) + 1
                 I1 = Val(Left(Pat(IZ), 1)) + 1
                 For I2 = 1 To NS
                     If Mid(Pat(IZ), I2 + 1, 1) = "1" Then
@@ -1384,6 +1386,7 @@ LOOPEND:
                 CSN(0, 0, 0) = CSN(0, 0, 0) + 1
             Next
         Next
+        ArrangeData()
         WriteF = True
     End Sub
 

@@ -299,12 +299,15 @@ Friend Class FormData
         Dim KeyCode As Keys = eventArgs.KeyCode
         If KeyCode = System.Windows.Forms.Keys.Return Then
             TextKeyReturn()
+            ' Mono leaves the focus on the hidden editor; the grid takes the next keys.
+            If Not Text1.Visible Then DataGridView1.Select()
             eventArgs.SuppressKeyPress = True
             Exit Sub
         End If
         If KeyCode = System.Windows.Forms.Keys.Escape Then
             TextF = False
             Text1.Visible = False
+            DataGridView1.Select()
             eventArgs.SuppressKeyPress = True
             Exit Sub
         End If

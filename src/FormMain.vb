@@ -62,6 +62,17 @@ Friend Class FormMain
         'ヘルプファイル設定
         HelpFile = System.IO.Path.Combine(SysPath, "Class.chm")
 
+        ' Mono makes each new MDI child the active one as it is created, hidden or not, so the
+        ' window the user works in got Deactivate and never Activated again. In front from the
+        ' start, the new child takes the activation from no one; as it is first shown, the active
+        ' child comes to the front again and gives the activation up as on Windows.
+        For Each C As Control In Controls
+            If TypeOf C Is MdiClient Then AddHandler C.ControlAdded, Sub(S As Object, E As ControlEventArgs)
+                                                                      E.Control.BringToFront()
+                                                                      AddHandler CType(E.Control, Form).Load, Sub() If ActiveControl IsNot Nothing Then ActiveControl.BringToFront()
+                                                                  End Sub
+        Next
+
         '背景子画面生成
         For I = 1 To 4
             FormDataA(I) = New FormData
@@ -139,8 +150,7 @@ Friend Class FormMain
         ' same way as the Open menu item.
         If commands.Length = 2 Then
             MenuNo = 1
-            FileName = commands(1)
-            OpenFile()
+            OpenFile(commands(1))
         End If
 
     End Sub
@@ -381,9 +391,10 @@ Friend Class FormMain
                 MenuNo = Index
                 QuerySaveData()
                 If OkF = False Then Exit Sub
-                InputOpenFileName(FileName)
+                FName = FileName
+                InputOpenFileName(FName)
                 If OkF = False Then Exit Sub
-                OpenFile()
+                OpenFile(FName)
 
             Case 4 '上書き保存
                 OverWriteData()
@@ -422,8 +433,7 @@ Friend Class FormMain
                 QuerySaveData()
                 If OkF = False Then Exit Sub
                 ' Recent-file tags 11 to 17 map to UserFileName(1) to UserFileName(7).
-                FileName = UserFileName(Index - 10)
-                OpenFile()
+                OpenFile(UserFileName(Index - 10))
 
             Case 19 '終了
                 Me.Close()
@@ -444,6 +454,8 @@ Friend Class FormMain
     Private Sub MenuEdit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuLineOrder.Click, mnuLinePaste.Click, mnuLineInsert.Click, mnuLineDelete.Click, mnuLineCut.Click, mnuPaste.Click, mnuDuplicate.Click, mnuDelete.Click, mnuCut.Click, mnuCopy.Click, mnuArrangeName.Click, mnuAppend.Click
         Dim Index As Integer = CInt(CType(eventSender, System.Windows.Forms.ToolStripMenuItem).Tag)
 
+        ' A shortcut key still reaches an item enabled for a data window that is no longer active.
+        If ActiveFormDataNo = 0 Then Exit Sub
         EditDo(Index)
     End Sub
 
@@ -697,7 +709,9 @@ Friend Class FormMain
         System.Windows.Forms.Help.ShowHelp(Me, HelpFile, System.Windows.Forms.HelpNavigator.Topic)
     End Sub
     Private Sub MenuHomePage_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuHomePage.Click
-        Process.Start("http://www.vendor-homepage.example/")
+        Dim Url As String = "http://www.vendor-homepage.example/"
+        ' Mono no longer hands a URL to the system's opener by itself.
+        If Type.GetType("Mono.Runtime") Is Nothing Then Process.Start(Url) Else Process.Start("xdg-open", Url)
     End Sub
     Private Sub mnuHelpVersion_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuVersion.Click
         DisplayVersion()
@@ -787,9 +801,12 @@ Friend Class FormMain
         End Select
     End Sub
     'ファイルを開く
-    Private Sub OpenFile()
+    Private Sub OpenFile(ByVal Name As String)
+        ' A refused open leaves the data in memory with the name of its own file.
+        Dim OldName As String = FileName
+        FileName = Name
         LoadData()
-        If OkF = False Then Exit Sub
+        If OkF = False Then FileName = OldName : Exit Sub
 
         'メインタイトル設定
         SetMainCaption()

@@ -344,9 +344,9 @@ Module VBMy
             ' icon.
             Ans = MsgBox(Prom, MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, AppName)
             Select Case Ans
-                ' On Yes, OkF changes only if OverWriteData has to ask for a file name; otherwise
-                ' it keeps whatever value it had before.
+                ' On Yes, OkF turns False only when the save dialog is cancelled or the save fails.
                 Case MsgBoxResult.Yes ' 保存
+                    OkF = True
                     OverWriteData()
                 Case MsgBoxResult.No ' 保存しない
                     OkF = True
