@@ -13,8 +13,10 @@ Partial Class FormInputN
             If Not components Is Nothing Then
                 components.Dispose()
             End If
+            ' Only here: from the finalizer at exit, Mono's Form.Dispose reaches fonts already
+            ' finalized.
+            MyBase.Dispose(Disposing)
         End If
-        MyBase.Dispose(Disposing)
     End Sub
     'Windows フォーム デザイナで必要です。
     Private components As System.ComponentModel.IContainer

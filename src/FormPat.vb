@@ -198,6 +198,8 @@ Friend Class FormPat
 
             Next
             .Columns(0).HeaderCell.Value = UInt(RSN(0, 0), 3)
+            ' Mono does not repaint a header cell whose value changes.
+            .Invalidate()
 
         End With
 

@@ -165,13 +165,13 @@ Module Print_Renamed
         Next N1
         ' Rounds the longest group up past the next multiple of 5, so there is always at least one
         ' spare row: 23 gives 25 and 25 gives 30.
-        PE = PE \ 5 * 5 + 5 'ページ行数
+        PE = (PE \ 5) * 5 + 5 'ページ行数
         'ページ数設定
         PR = PrintRowN - TopH - BottomL - 2
         If PR < 5 Then PR = 5
         ' Rows per page are a multiple of 5 and at least 5, matching the thick rule DrawFrameB
         ' draws every fifth row.
-        PR = PR \ 5 * 5
+        PR = (PR \ 5) * 5
         PS = (PE - 1) \ PR + 1 'グループ行数
         PageN = N0 * PS 'ページ総数
         ' Pages run across all column groups before moving down a row block. With N0 = 3, page 5
@@ -181,7 +181,7 @@ Module Print_Renamed
         XF = XS + XF - 1 '列終点項目番号
         ' This clamp must stay before the header loop, which overwrites JN1 with item numbers.
         If XF >= JN1 Then XF = JN1
-        nn = (PageNo - 1) \ N0 * PR + 1 '行始点項目番号
+        nn = ((PageNo - 1) \ N0) * PR + 1 '行始点項目番号
         N2 = nn + PR - 1 '行終点項目番号
         If N2 >= PE Then N2 = PE
         '印刷開始
@@ -362,7 +362,7 @@ Loop1:      Next nn
         N1 = N0 * X + 1
         N2 = N1 + X - 1
         If N2 >= JN Then N2 = JN
-        NS0 = (PageNo - 1) \ N4 * Y + 1
+        NS0 = ((PageNo - 1) \ N4) * Y + 1
         NS2 = NS0 + Y - 1
         If NS2 >= NP Then NS2 = NP
         PrintHeader()
@@ -509,18 +509,18 @@ Loop1:      Next nn
             K = KP(N1)
             If CSN(0, K, 0) > PE Then PE = CSN(0, K, 0)
         Next N1
-        PE = PE \ 5 * 5 + 5 'ページ行数
+        PE = (PE \ 5) * 5 + 5 'ページ行数
         'ページ数設定
         PR = PrintRowN - TopH - BottomL - 2
         If PR < 5 Then PR = 5
-        PR = PR \ 5 * 5
+        PR = (PR \ 5) * 5
         PS = (PE - 1) \ PR + 1 'グループ行数
         PageN = N0 * PS 'ページ総数
         nn = (PageNo - 1) Mod N0 '横グループ番号
         XS = nn * XF + 1 '列始点項目番号
         XF = XS + XF - 1 '列終点項目番号
         If XF >= KC Then XF = KC
-        nn = (PageNo - 1) \ N0 * PR + 1 '行始点項目番号
+        nn = ((PageNo - 1) \ N0) * PR + 1 '行始点項目番号
         N2 = nn + PR - 1 '行終点項目番号
         If N2 >= PE Then N2 = PE
         '印刷開始
@@ -698,6 +698,7 @@ exit1:  'Y方向罫線描画
     '-------------------------------------------------------------------------------------
     Dim PrintFont As Font
     Dim PrintK As Single ' 文字の位置の単位の換算
+    Dim FontK As Single ' 文字の大きさの換算
 
     ''' <summary>
     ''' Lists the installed printers and selects PrinterName (else the first).
@@ -742,9 +743,9 @@ exit1:  'Y方向罫線描画
         ' A printer draws from the corner of its printable area; the preview from the paper's.
         If Not PreviewF Then R.Offset(-PrinterObject.PageSettings.HardMarginX, -PrinterObject.PageSettings.HardMarginY)
         ' Mono's printer graphics place text in points; lines and measures are in hundredths of an
-        ' inch.
-        PrintK = 1
-        If Not PreviewF And Type.GetType("Mono.Runtime") IsNot Nothing Then PrintK = 0.72F
+        ' inch. Its fonts are drawn there at 96/72 of their size, so they are asked for at 72/96.
+        PrintK = 1 : FontK = 1
+        If Not PreviewF And Type.GetType("Mono.Runtime") IsNot Nothing Then PrintK = 0.72F : FontK = 0.75F
         PrintFont = New Font(PrinterFontName, PrinterFontSize)
         ' The same measure as SetScreenFont: the advance of one half-width character.
         PrintCharW = G.MeasureString("AA", PrintFont).Width - G.MeasureString("A", PrintFont).Width
@@ -757,6 +758,7 @@ exit1:  'Y方向罫線描画
         MarginHead = MarginTop + TitleHeight
         PrintRowN = Int((MarginBottom - MarginHead) / PrintCharH) - 1
         PrintColN = Int((MarginRight - MarginLeft) / PrintCharW)
+        PrintFont = New Font(PrinterFontName, PrinterFontSize * FontK)
     End Sub
 
     ''' <summary>
@@ -766,8 +768,9 @@ exit1:  'Y方向罫線描画
         Dim T As String = HText
         If HPageF Then T = Trim(T & "  " & PageNo & "/" & PageN)
         With PrinterObject.Graphics
-            If HTitleF Then .DrawString(HTitle, New Font(TitleFontName, TitleFontSize), Brushes.Black, PrintK * MarginLeft, PrintK * MarginTop)
-            .DrawString(T, PrintFont, Brushes.Black, PrintK * (MarginRight - .MeasureString(T, PrintFont).Width), PrintK * MarginTop)
+            If HTitleF Then .DrawString(HTitle, New Font(TitleFontName, TitleFontSize * FontK), Brushes.Black, PrintK * MarginLeft, PrintK * MarginTop)
+            ' The text's width as drawn is already in the units that place it.
+            .DrawString(T, PrintFont, Brushes.Black, PrintK * MarginRight - .MeasureString(T, PrintFont).Width, PrintK * MarginTop)
         End With
     End Sub
 

@@ -63,7 +63,19 @@ Namespace Global.VBAll
                 H = .Font.Height + 6
                 .ColumnHeadersHeight = H
                 .RowTemplate.Height = H
+                ' Mono's cell styles keep the font the grid had when it was made, so they follow
+                ' the grid's font from here on.
+                SetDGVFont(dgv, EventArgs.Empty)
+                RemoveHandler .FontChanged, AddressOf SetDGVFont
+                AddHandler .FontChanged, AddressOf SetDGVFont
             End With
+        End Sub
+
+        Private Sub SetDGVFont(ByVal sender As Object, ByVal e As EventArgs)
+            Dim dgv As DataGridView = sender
+            dgv.DefaultCellStyle.Font = dgv.Font
+            dgv.ColumnHeadersDefaultCellStyle.Font = dgv.Font
+            dgv.RowHeadersDefaultCellStyle.Font = dgv.Font
         End Sub
 
         ''' <summary>
