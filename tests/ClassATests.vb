@@ -148,6 +148,17 @@ Public Class ClassATests
                 Assert.Equal(NB(1), CSN(0, 1, 0))
                 Assert.Equal(NB(2), CSN(0, 2, 0))
                 Assert.Equal(12, CSN(0, 0, 0))
+                ' Each class's pattern counts are those of its students, and none remain.
+                For C = 1 To NC
+                    For T = 1 To NP
+                        Dim N As Integer = 0
+                        For I = 1 To NB(C)
+                            If StudPat(StudI(C, I) Mod 10000) = T Then N += 1
+                        Next
+                        Assert.Equal(N, CPN(C, T))
+                    Next
+                Next
+                Assert.Equal(0, RSN(0, 0))
                 Assert.True(Forms.FormClassA.Visible)
             End Sub)
     End Sub

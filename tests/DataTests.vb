@@ -55,6 +55,31 @@ Public Class DataTests
             End Sub)
     End Sub
 
+    <Fact> Sub TypedKeysAllReachTheCellAndTheWindowStaysActive()
+        Dim F As FormData = ShowData(4)
+        Run(Sub()
+                Dim G = F.DataGridView1
+                Choose(Main.mnuKeyStop)
+                G.CurrentCell = G.Rows(12).Cells(0)
+                G.Focus()
+                Keyboard("type 1401")
+                Keyboard("key Return")
+                Assert.Equal("1401", Cell(F, 13, 1))
+                ' With 停止 the cell stays current and the grid takes the next keys.
+                Keyboard("type 7")
+                Keyboard("key Return")
+                Assert.Equal("7", Cell(F, 13, 1))
+                Assert.Equal(12, G.CurrentCell.RowIndex)
+                ' The edit made the hidden class composition window, and the window the user works
+                ' in stays the active one: 編集 offers the items for its selection.
+                Assert.Equal(4, ActiveFormDataNo)
+                SetSelectCells(G, 1, 2, 2, 2)
+                Main.MenuEdit.ShowDropDown()
+                Main.MenuEdit.HideDropDown()
+                Assert.True(Main.mnuCut.Enabled And Main.mnuArrangeName.Enabled And Main.mnuDuplicate.Enabled)
+            End Sub)
+    End Sub
+
     <Fact> Sub BlockEditsAndTheirUndo()
         Dim F As FormData = ShowData(1)
         Run(Sub()

@@ -75,6 +75,20 @@ Public Class FileTests
         ' Yes saves it first.
         Run(Sub() Main.mnuFileName1.PerformClick(), Press(DialogResult.Yes))
         Run(Sub() Assert.Equal("kept", StudD(1, 6)))
+        ' After a refused open, Yes saves and lets the close go on.
+        IO.File.Delete(IO.Path.Combine(Folder, "None.csd"))
+        Run(Sub()
+                UserFileName(1) = IO.Path.Combine(Folder, "None.csd")
+                Main.mnuFileName1.PerformClick()
+            End Sub, Press(DialogResult.OK))
+        Dim Closing As New FormClosingEventArgs(CloseReason.UserClosing, False)
+        Run(Sub()
+                StudD(1, 6) = "saved"
+                WriteF = True
+                Fire(Main, "FormMain_FormClosing", Main, Closing)
+            End Sub, Press(DialogResult.Yes))
+        Assert.False(Closing.Cancel)
+        Run(Sub() Assert.False(WriteF))
     End Sub
 
     <Fact> Sub MissingWrongVersionAndCutFilesAreRefused()
@@ -86,16 +100,22 @@ Public Class FileTests
         Lines(0) = "5.06"
         Array.Resize(Lines, Lines.Length - 3)
         IO.File.WriteAllLines(Cut, Lines)
+        IO.File.Delete(IO.Path.Combine(Folder, "None.csd"))
         Start()
+        Dim Open As String = FileName
         For Each F In New String() {IO.Path.Combine(Folder, "None.csd"), Old, Cut}
             Run(Sub()
-                    FileName = F
-                    LoadData()
+                    UserFileName(1) = F
+                    Main.mnuFileName1.PerformClick()
+                End Sub, Press(DialogResult.OK))
+            Assert.Contains(F, Messages(0))
+            Run(Sub()
                     Assert.False(OkF)
                     ' A missing file or another version leaves the open data as it was.
                     If F <> Cut Then Assert.Equal("青木　健太", StudD(1, 2))
-                End Sub, Press(DialogResult.OK))
-            Assert.Contains(F, Messages(0))
+                    ' The next save writes the file that was open.
+                    Assert.Equal(Open, FileName)
+                End Sub)
         Next
     End Sub
 

@@ -170,6 +170,19 @@ Friend Module Gui
         Target.GetType().GetMethod(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Target, Args)
     End Sub
 
+    ''' <summary>
+    ''' Sends keys as the keyboard does (xdotool KeyArgs, such as "type 1401" or "key Return") to
+    ''' the program's window, where Mono hands them to the control that has its focus.
+    ''' </summary>
+    Public Sub Keyboard(ByVal KeyArgs As String)
+        Dim Words() As String = KeyArgs.Split(" "c)
+        Diagnostics.Process.Start("xdotool", Words(0) & " --window " & Main.Handle.ToString() & " " & Words(1)).WaitForExit()
+        For I = 1 To 20
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Next
+    End Sub
+
     ''' <summary>Types T into the dialog's first text box and presses OK.</summary>
     Public Function TypeIn(ByVal T As String) As Action(Of Form)
         Return Sub(F)

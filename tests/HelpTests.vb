@@ -48,6 +48,30 @@ Public Class HelpTests
         End Try
     End Sub
 
+    <Fact> Sub HomePageGoesToTheSystemsOpener()
+        Start()
+        ' A recording xdg-open, first on PATH.
+        Dim Bin As String = IO.Path.Combine(Folder, "bin")
+        Dim Opened As String = IO.Path.Combine(Folder, "opened.txt")
+        IO.Directory.CreateDirectory(Bin)
+        IO.File.Delete(Opened)
+        IO.File.WriteAllText(IO.Path.Combine(Bin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > """ & Opened & """" & vbLf)
+        Diagnostics.Process.Start("chmod", "+x " & IO.Path.Combine(Bin, "xdg-open")).WaitForExit()
+        Dim Path As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", Bin & ":" & Path)
+        Try
+            Run(Sub() Choose(Main.mnuHomePage))
+            For I = 1 To 100
+                If IO.File.Exists(Opened) AndAlso IO.File.ReadAllText(Opened) <> "" Then Exit For
+                Threading.Thread.Sleep(50)
+            Next
+            Assert.Equal("http://www.vendor-homepage.example/", IO.File.ReadAllText(Opened).Trim())
+            Run(Sub() Assert.True(Main.Visible))
+        Finally
+            Environment.SetEnvironmentVariable("PATH", Path)
+        End Try
+    End Sub
+
     <Fact> Sub RegistrationIsRefusedAndTheTrialStays()
         Start()
         Run(Sub() Choose(Main.mnuHelpResist), TypeIn("山田　太郎"), TypeIn("1234-5678"), Press(DialogResult.OK))

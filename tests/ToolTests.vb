@@ -17,8 +17,12 @@ Public Class ToolTests
                                            End Sub)
         Run(Sub()
                 Assert.Equal(Size, ScreenFontSize)
-                Assert.Equal(Size, FormDataA(1).DataGridView1.Font.Size)
-                Assert.Equal(Size, Forms.FormPat.DataGridView1.Font.Size)
+                ' The cells and headers draw in it.
+                For Each G In New DataGridView() {FormDataA(1).DataGridView1, Forms.FormPat.DataGridView1}
+                    Assert.Equal(Size, G.Rows(0).Cells(0).InheritedStyle.Font.Size)
+                    Assert.Equal(Size, G.Columns(0).HeaderCell.InheritedStyle.Font.Size)
+                    Assert.Equal(Size, G.Rows(0).HeaderCell.InheritedStyle.Font.Size)
+                Next
                 Assert.Equal(ScreenFont.Height + 6, FormDataA(1).DataGridView1.Rows(0).Height)
                 Assert.Equal(ScreenFont.Height + 5, CharHeight)
             End Sub)
