@@ -192,7 +192,9 @@ Friend Class FormData
                 GetText()
                 SetCellPos(DataGridView1, XX, YY)
                 If OkF = False Then Exit Sub
-                Call Activate()
+                ' Mono's Activate of the active window takes the focus from the grid, whose Leave
+                ' clears the selection.
+                If FormMain.ActiveMdiChild IsNot Me Then Call Activate()
                 DataGridView1.Select()
                 GetSelectCells(DataGridView1, IA, JA, IB, JB)
                 Select Case FormNo
@@ -223,6 +225,10 @@ Friend Class FormData
                                 End If
                             End If
                         End If
+                        ' Mono's grid selects the clicked cell when this handler returns; the block
+                        ' is selected again after that.
+                        Dim RowF As Boolean = CheckSelectRow(DataGridView1)
+                        BeginInvoke(Sub() SetSelectDGV(DataGridView1, IA, JA, IB, JB, RowF))
                         ContextMenuStrip1.Show(DataGridView1, New System.Drawing.Point(XX, YY))
                     Case 5
                     Case 6
