@@ -168,6 +168,21 @@ Public Class DataTests
             End Sub)
     End Sub
 
+    <Fact> Sub RightClickMenuKeepsTheSelectedRows()
+        Dim F As FormData = ShowData(1)
+        Run(Sub()
+                Dim G = F.DataGridView1
+                SetSelectRows(G, 1, 2)
+                Dim R As Drawing.Rectangle = G.GetCellDisplayRectangle(0, 0, False)
+                Mouse(G, R.X + 5, R.Y + 5, 3)
+                Assert.True(F.pumLineCut.Enabled)
+                F.ContextMenuStrip1.Close()
+                F.pumLineCut.PerformClick()
+                Assert.Equal("1年1組" & vbTab & "11" & vbCrLf & "1年2組" & vbTab & "12" & vbCrLf, Clipboard.GetText())
+                Assert.Equal("1年3組", Cell(F, 1, 1))
+            End Sub)
+    End Sub
+
     <Fact> Sub RowInsertWithoutRoomIsRefused()
         Dim F As FormData = ShowData(2)
         Run(Sub()

@@ -176,7 +176,17 @@ Friend Module Gui
     ''' </summary>
     Public Sub Keyboard(ByVal KeyArgs As String)
         Dim Words() As String = KeyArgs.Split(" "c)
-        Diagnostics.Process.Start("xdotool", Words(0) & " --window " & Main.Handle.ToString() & " " & Words(1)).WaitForExit()
+        Xdotool(Words(0) & " --window " & Main.Handle.ToString() & " " & Words(1))
+    End Sub
+
+    ''' <summary>Clicks mouse button B at X, Y of control C, as the mouse does.</summary>
+    Public Sub Mouse(ByVal C As Control, ByVal X As Integer, ByVal Y As Integer, ByVal B As Integer)
+        Dim P As Drawing.Point = C.PointToScreen(New Drawing.Point(X, Y))
+        Xdotool("mousemove " & P.X & " " & P.Y & " click " & B)
+    End Sub
+
+    Private Sub Xdotool(ByVal Args As String)
+        Diagnostics.Process.Start("xdotool", Args).WaitForExit()
         For I = 1 To 20
             Application.DoEvents()
             Thread.Sleep(10)
