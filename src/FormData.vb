@@ -114,7 +114,8 @@ Friend Class FormData
         ' the data.
         GetText()
         GetData(FormNo)
-        ActiveFormDataNo = 0
+        ' Under Mono the next active window may already be set (FormMain's MdiClient layout).
+        If ActiveFormDataNo = FormNo Then ActiveFormDataNo = 0
     End Sub
 
     Private Sub FormData_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown

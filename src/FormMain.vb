@@ -65,12 +65,17 @@ Friend Class FormMain
         ' Mono makes each new MDI child the active one as it is created, hidden or not, so the
         ' window the user works in got Deactivate and never Activated again. In front from the
         ' start, the new child takes the activation from no one; as it is first shown, the active
-        ' child comes to the front again and gives the activation up as on Windows.
+        ' child comes to the front again and gives the activation up as on Windows. Mono raises
+        ' Activated only while the focus has not yet reached the child, so the active data window
+        ' is also taken from the child in front, which the front changes lay out again.
         For Each C As Control In Controls
-            If TypeOf C Is MdiClient Then AddHandler C.ControlAdded, Sub(S As Object, E As ControlEventArgs)
-                                                                      E.Control.BringToFront()
-                                                                      AddHandler CType(E.Control, Form).Load, Sub() If ActiveControl IsNot Nothing Then ActiveControl.BringToFront()
-                                                                  End Sub
+            If TypeOf C Is MdiClient Then
+                AddHandler C.ControlAdded, Sub(S As Object, E As ControlEventArgs)
+                                               E.Control.BringToFront()
+                                               AddHandler CType(E.Control, Form).Load, Sub() If ActiveControl IsNot Nothing Then ActiveControl.BringToFront()
+                                           End Sub
+                AddHandler C.Layout, Sub() ActiveFormDataNo = If(TypeOf ActiveMdiChild Is FormData, CType(ActiveMdiChild, FormData).FormNo, 0)
+            End If
         Next
 
         '背景子画面生成

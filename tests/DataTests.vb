@@ -80,6 +80,16 @@ Public Class DataTests
             End Sub)
     End Sub
 
+    <Fact> Sub TheActiveDataWindowFollowsTheViewMenu()
+        Start()
+        Run(Sub()
+                For Each Item In New ToolStripMenuItem() {Main.mnuOldClass, Main.mnuStudent, Main.mnuOldClass, Main.mnuStudent}
+                    Choose(Item)
+                    Assert.Same(Main.ActiveMdiChild, FormDataA(ActiveFormDataNo))
+                Next
+            End Sub)
+    End Sub
+
     <Fact> Sub BlockEditsAndTheirUndo()
         Dim F As FormData = ShowData(1)
         Run(Sub()
