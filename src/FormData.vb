@@ -226,10 +226,7 @@ Friend Class FormData
                                 End If
                             End If
                         End If
-                        ' Mono's grid selects the clicked cell when this handler returns; the block
-                        ' is selected again after that.
-                        Dim RowF As Boolean = CheckSelectRow(DataGridView1)
-                        BeginInvoke(Sub() SetSelectDGV(DataGridView1, IA, JA, IB, JB, RowF))
+                        KeepSelection(DataGridView1)
                         ContextMenuStrip1.Show(DataGridView1, New System.Drawing.Point(XX, YY))
                     Case 5
                     Case 6

@@ -170,7 +170,9 @@ Friend Class FormDataRefer
                     SetCellPos(DataGridView1, X, Y)
                     If OkF = False Then Exit Sub
 
-                    Me.Activate()
+                    ' Mono's Activate of the active window takes the focus from the grid, whose
+                    ' Leave clears the selection.
+                    If FormMain.ActiveMdiChild IsNot Me Then Me.Activate()
                     DataGridView1.Select()
 
                     GetSelectCells(DataGridView1, IA, JA, IB, JB)
@@ -201,6 +203,7 @@ Friend Class FormDataRefer
                             If ReferP(0) > 0 Then pumSwap.Enabled = True
                         End If
                     End If
+                    KeepSelection(DataGridView1)
                     ContextMenuStrip1.Show(DataGridView1, New System.Drawing.Point(X, Y))
             End Select
         End With

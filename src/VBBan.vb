@@ -14,4 +14,15 @@ Module VBBan
         End If
     End Sub
 
+    ''' <summary>
+    ''' Called from a right click's MouseDown: Mono's grid then selects the clicked cell, and the
+    ''' selection of this moment is selected again after that.
+    ''' </summary>
+    Public Sub KeepSelection(ByVal dgv As DataGridView)
+        Dim Row1, Col1, Row2, Col2 As Integer
+        Dim RowF As Boolean = CheckSelectRow(dgv)
+        GetSelectCells(dgv, Row1, Col1, Row2, Col2)
+        dgv.BeginInvoke(Sub() SetSelectDGV(dgv, Row1, Col1, Row2, Col2, RowF))
+    End Sub
+
 End Module
