@@ -17,6 +17,8 @@ Public Class ToolTests
                                            End Sub)
         Run(Sub()
                 Assert.Equal(Size, ScreenFontSize)
+                Assert.Equal(Size, FormDataA(1).DataGridView1.Font.Size)
+                Assert.Equal(Size, Forms.FormPat.DataGridView1.Font.Size)
                 ' The cells and headers draw in it.
                 For Each G In New DataGridView() {FormDataA(1).DataGridView1, Forms.FormPat.DataGridView1}
                     Assert.Equal(Size, G.Rows(0).Cells(0).InheritedStyle.Font.Size)
