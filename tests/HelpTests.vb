@@ -1,6 +1,6 @@
 Option Strict Off
 
-''' <summary>J33 to J35 (ヘルプ) and the trial's rules.</summary>
+''' <summary>J31, J33 to J35 (ヘルプ) and the trial's rules.</summary>
 Public Class HelpTests
 
     Private Shared Sub Serve(ByVal Version As String)
@@ -8,6 +8,15 @@ Public Class HelpTests
         IO.Directory.CreateDirectory(D)
         IO.File.WriteAllText(IO.Path.Combine(D, "version.txt"), Version & vbLf)
         SaveSetting(ProjectName, "VerUp", "Server", New Uri(D).AbsoluteUri & "/")
+    End Sub
+
+    <Fact> Sub HelpFileHoldsEveryPageTheWindowsOpen()
+        Start()
+        ' The CHM's directory holds each page's name as UTF-8 text.
+        Dim Chm As String = Text.Encoding.UTF8.GetString(IO.File.ReadAllBytes(HelpFile))
+        For Each Page As String In {"index", "OldClass", "NewClass", "Subject", "Student", "ClassA", "ClassB", "ClassRefer", "DataRefer", "ファイル", "クラス編成"}
+            Assert.Contains("/" & Page & ".htm", Chm)
+        Next
     End Sub
 
     <Fact> Sub VersionShowsTheTrialDaysLeft()
