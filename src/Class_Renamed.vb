@@ -106,10 +106,13 @@ Module Class_Renamed
             .M = I
             .Text = "パターン代入"
             .ShowDialog()
+            I = .N
+            ' Disposed here: at exit Mono finalizes the message boxes it owned, which lay out an
+            ' undisposed dialog with fonts already finalized.
+            .Dispose()
         End With
         If OkF = False Then Exit Sub
         'パターンを代入
-        I = FormInputN.N
         PatDownUp(C, T, I)
         ' Logged with a positive count; undo case 23 negates it.
         SetDo(23, -1, C, T, I, 0, "", "", False)
@@ -127,10 +130,13 @@ Module Class_Renamed
             .M = I
             .Text = "パターン引き抜き"
             .ShowDialog()
+            I = .N
+            ' Disposed here: at exit Mono finalizes the message boxes it owned, which lay out an
+            ' undisposed dialog with fonts already finalized.
+            .Dispose()
         End With
         If OkF = False Then Exit Sub
         'パターンを引き抜き
-        I = FormInputN.N
         ' The count is negated to take students back out. Case 24 logs the negative value, and
         ' undo negates it again.
         I = -I

@@ -247,9 +247,15 @@ Friend Class FormData
 
     Private Sub DataGridView1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataGridView1.KeyDown
         If e.KeyCode = Keys.Return Then
-            ' The editor is placed over the cell's display rectangle, so it only opens for a cell
-            ' that is on screen. (Mono never sets Cell.Displayed, so the rectangle itself is asked.)
-            If Not DataGridView1.GetCellDisplayRectangle(DataGridView1.CurrentCell.ColumnIndex, DataGridView1.CurrentCell.RowIndex, False).IsEmpty Then SetText()
+            ' Mono's grid moves its current cell down after this handler all the same, so the
+            ' cell is put back and the editor opened after that.
+            Dim Cell As DataGridViewCell = DataGridView1.CurrentCell
+            BeginInvoke(Sub()
+                            DataGridView1.CurrentCell = Cell
+                            ' The editor is placed over the cell's display rectangle, so it only opens for a cell
+                            ' that is on screen. (Mono never sets Cell.Displayed, so the rectangle itself is asked.)
+                            If Not DataGridView1.GetCellDisplayRectangle(Cell.ColumnIndex, Cell.RowIndex, False).IsEmpty Then SetText()
+                        End Sub)
             e.SuppressKeyPress = True
             Exit Sub
         End If

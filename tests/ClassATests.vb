@@ -67,8 +67,18 @@ Public Class ClassATests
                 Assert.Equal(11, RSN(0, 0))
                 Assert.Contains("(  1)", CStr(Forms.FormPat.DataGridView1.Rows(0).Cells(0).Value))
             End Sub)
-        Run(Sub() Forms.FormClassA.pumPatUp.PerformClick(), TypeIn("1"))
+        ' パターン引き抜き from the pattern window's own menu, opened by a real right click.
+        Dim G As DataGridView = Nothing
         Run(Sub()
+                G = Forms.FormPat.DataGridView1
+                Dim R As Drawing.Rectangle = G.GetCellDisplayRectangle(0, 0, False)
+                Mouse(G, R.X + 5, R.Y + 5, 3)
+                Forms.FormPat.ContextMenuStrip1.Close()
+            End Sub)
+        Run(Sub() Forms.FormPat.pumPatUp.PerformClick(), TypeIn("1"))
+        Run(Sub()
+                G.EndEdit()
+                Assert.Equal(UInt(PatN(1), 3), CStr(G.Rows(0).Cells(0).Value))
                 Assert.Equal(0, CPN(2, 1))
                 Assert.Equal(0, CSN(0, 2, 0))
                 Choose(Main.mnuUnDo)

@@ -69,6 +69,11 @@ Public Class DataTests
                 Keyboard("type 7")
                 Keyboard("key Return")
                 Assert.Equal("7", Cell(F, 13, 1))
+                ' Enter on the grid opens the editor on the same cell.
+                Keyboard("key Return")
+                Keyboard("type 8")
+                Keyboard("key Return")
+                Assert.Equal("8", Cell(F, 13, 1))
                 Assert.Equal(12, G.CurrentCell.RowIndex)
                 ' The edit made the hidden class composition window, and the window the user works
                 ' in stays the active one: 編集 offers the items for its selection.
