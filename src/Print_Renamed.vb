@@ -113,6 +113,7 @@ Module Print_Renamed
         Dim KP(20), K, PE, PS As Integer
         Dim Text As String
         Dim gP(20, 50), kN0(20), Kn2(20, 50) As Integer
+        Dim I, AveT, AveN As Integer
         TopL = 5 : TopH = 2 : DataH = 1
         BottomL = 0 : BottomH = 0
         'グループ番号設定
@@ -264,7 +265,12 @@ Module Print_Renamed
                     JN1 = JP(N3) : JN0 = JL(N3)
                     Select Case JN1
                         Case 5 '教科平均
-                            Text = FNUF(Str(CH(K)), JN0)
+                            ' The average of all of the group's students, taken as CalcAve takes it.
+                            AveT = 0 : AveN = 0
+                            For I = 1 To kN0(K)
+                                If StudAve(gP(K, I)) >= 0 Then AveT += StudAve(gP(K, I)) : AveN += 1
+                            Next I
+                            Text = FNUF(Str(If(AveN > 0, CInt(AveT / AveN), 0)), JN0)
                         Case <= 7
                             Text = Space(JN0)
                         Case Else
@@ -747,9 +753,10 @@ exit1:  'Y方向罫線描画
         PrintK = 1 : FontK = 1
         If Not PreviewF And Type.GetType("Mono.Runtime") IsNot Nothing Then PrintK = 0.72F : FontK = 0.75F
         PrintFont = New Font(PrinterFontName, PrinterFontSize)
-        ' The same measure as SetScreenFont: the advance of one half-width character.
-        PrintCharW = G.MeasureString("AA", PrintFont).Width - G.MeasureString("A", PrintFont).Width
         PrintCharH = PrintFont.GetHeight(G)
+        PrintFont = New Font(PrinterFontName, PrinterFontSize * FontK)
+        ' The same measure as SetScreenFont: the advance of one half-width character, as drawn.
+        PrintCharW = (G.MeasureString("AA", PrintFont).Width - G.MeasureString("A", PrintFont).Width) / PrintK
         MarginLeft = R.Left
         MarginTop = R.Top
         MarginRight = R.Right
@@ -758,7 +765,6 @@ exit1:  'Y方向罫線描画
         MarginHead = MarginTop + TitleHeight
         PrintRowN = Int((MarginBottom - MarginHead) / PrintCharH) - 1
         PrintColN = Int((MarginRight - MarginLeft) / PrintCharW)
-        PrintFont = New Font(PrinterFontName, PrinterFontSize * FontK)
     End Sub
 
     ''' <summary>
