@@ -252,8 +252,9 @@ Friend Class FormData
             Dim Cell As DataGridViewCell = DataGridView1.CurrentCell
             BeginInvoke(Sub()
                             DataGridView1.CurrentCell = Cell
-                            ' The editor is placed over the cell's display rectangle, so it only opens for a cell
-                            ' that is on screen. (Mono never sets Cell.Displayed, so the rectangle itself is asked.)
+                            ' The editor is placed over the cell's display rectangle, so it only opens
+                            ' for a cell that is on screen. (Mono never sets Cell.Displayed, so the
+                            ' rectangle itself is asked.)
                             If Not DataGridView1.GetCellDisplayRectangle(Cell.ColumnIndex, Cell.RowIndex, False).IsEmpty Then SetText()
                         End Sub)
             e.SuppressKeyPress = True
