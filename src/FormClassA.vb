@@ -73,6 +73,7 @@ Friend Class FormClassA
 		If RowND < 1 Then RowND = 1
         ' The bitmap holds one column and one row more than fit whole, because DisplayTable also
         ' draws the partly visible ColC and RowC.
+        Graphics1.Dispose() : Bitmap1.Dispose()
         Bitmap1 = New Bitmap((11 + CellL * (ColND + 1)) * CharWidth + 5, (FixH + CellH * (RowND + 1)) * CharHeight + 5)
         Graphics1 = Graphics.FromImage(Bitmap1)
         GraphicsA = Graphics1
@@ -338,6 +339,7 @@ Friend Class FormClassA
             GraphicsA.DrawLine(myPen, Lx, Yp, Rx, Yp)
 			Yp = Yp + CellHeight
 		Next 
+        myPen.Dispose()
         X1 = 11
         For t = ColA To ColC
             PrintD(X1, 0, HeaderForeColor, CName(t, 0))
@@ -388,13 +390,14 @@ Friend Class FormClassA
 
     ''' <summary>
     ''' These parameters and locals shadow the fields of the same names, so the fields ColP, RowP
-    ''' and ColC are not changed here.
+    ''' and ColC are not changed here. Row 0, the totals, is the second header line whatever the
+    ''' scroll position.
     ''' </summary>
     Private Sub DisplayCD1(ByVal ColP As Integer, ByVal RowP As Integer)
         Dim ColC As Integer = ColP - ColA
-        Dim RowC As Integer = RowP - RowA
+        Dim RowC As Integer = If(RowP = 0, -1, RowP - RowA)
         Dim X1 As Integer = 11 + (ColP - ColA) * CellL
-        Dim Y1 As Integer = 2 + (RowP - RowA) * CellH
+        Dim Y1 As Integer = 2 + RowC * CellH
         Dim Lx1 As Integer = LineLeft + FixWidth + ColC * CellWidth + 1
         Dim Ly1 As Integer = LineTop + FixHeight + RowC * CellHeight + 1
         Dim Lx2 As Integer = Lx1 + CellWidth - 2
@@ -435,7 +438,7 @@ Friend Class FormClassA
 		C1 = LineLeft + FixWidth + Ci * CellWidth + 1
 		R1 = LineTop + FixHeight + R * CellHeight + 1
         If P = 0 Then
-            B = CellBackColor
+            If C = ACol Then B = PosBackColor Else B = CellBackColor
         Else
 			' FormPat is reloaded only when the cursor moves to a different class, not on every
 			' row move.
@@ -449,13 +452,13 @@ Friend Class FormClassA
         myPen = New Pen(System.Drawing.ColorTranslator.FromOle(B))
         GraphicsA = Graphics1
         ' The cursor frame is drawn into the bitmap so it survives the next Paint, and straight
-        ' onto the control so it shows without a Refresh. P = 0 erases it by drawing in the cell
-        ' back colour.
+        ' onto the control so it shows without a Refresh. P = 0 erases it by drawing in the cell's
+        ' own back colour, the mark colour in the marked class.
         GraphicsA.DrawRectangle(myPen, C1, R1, W, H)
-        ' From here on GraphicsA points at the screen, so every method that draws into the bitmap
-        ' first sets GraphicsA back to Graphics1.
-        GraphicsA = Picture1.CreateGraphics()
-        GraphicsA.DrawRectangle(myPen, C1, R1, W, H)
+        Using G As Graphics = Picture1.CreateGraphics()
+            G.DrawRectangle(myPen, C1, R1, W, H)
+        End Using
+        myPen.Dispose()
 	End Sub
 	
 	Private Sub GetPos(ByVal X As Integer, ByVal Y As Integer, ByRef C As Integer, ByRef S As Integer)

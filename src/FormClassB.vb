@@ -99,6 +99,7 @@ Friend Class FormClassB
         If RowND < 1 Then RowND = 1
         ' The bitmap holds one column and one row more than fit. DisplayTable also draws ColC and
         ' RowC, the partly visible cell past the last whole one.
+        Graphics1.Dispose() : Bitmap1.Dispose()
         Bitmap1 = New System.Drawing.Bitmap( _
             (FixL + 1 + CellL * (ColND + 1)) * CharWidth + 5, _
             (FixH + CellH * (RowND + 1)) * CharHeight + 5)
@@ -459,6 +460,7 @@ Friend Class FormClassB
             GraphicsA.DrawLine(myPen, Column1, MB, CInt(Column1 + Y), CInt(MB))
             MB = MB + CellHeight
         Next J1
+        myPen.Dispose()
         ' Column Name
         MR = FixL + 1     ' Name Position
         For C As Integer = ColA To ColC
@@ -589,14 +591,17 @@ Friend Class FormClassB
         Column = CellWidth - 2
         Line = CellHeight - 2
         '
+        ' The erase takes the cell's own back colour, the mark colours of the marked pattern.
+        If Color1 = CellBackColor And PatM = StudPat(StudI(I, J) Mod 10000) Then Color1 = If(I = BCol And J = BRow, PosBackColor, MarkBackColor)
         myPen = New System.Drawing.Pen(System.Drawing.ColorTranslator.FromOle(Color1))
         GraphicsA = Graphics1
         GraphicsA.DrawRectangle(myPen, Y_Renamed, X_Renamed, Column, Line)
         ' The ring goes into the bitmap so it survives a repaint and onto the control so it shows
-        ' without Refresh. This leaves GraphicsA pointing at the control, which is why every
-        ' drawing routine first sets GraphicsA back to Graphics1.
-        GraphicsA = Picture1.CreateGraphics
-        GraphicsA.DrawRectangle(myPen, Y_Renamed, X_Renamed, Column, Line)
+        ' without Refresh.
+        Using G As System.Drawing.Graphics = Picture1.CreateGraphics
+            G.DrawRectangle(myPen, Y_Renamed, X_Renamed, Column, Line)
+        End Using
+        myPen.Dispose()
 
     End Sub
     '

@@ -91,6 +91,7 @@ Friend Class FormClassRefer
         If RowND < 1 Then RowND = 1
         ' The bitmap holds one more column and row than ColND and RowND, because DisplayTable also
         ' draws the partly visible cell at ColC and RowC.
+        Graphics1.Dispose() : Bitmap1.Dispose()
         Bitmap1 = New Bitmap((11 + CellL * (ColND + 1)) * CharWidth + 5, (2 + 1 * (RowND + 1)) * CharHeight + 5)
         Graphics1 = Graphics.FromImage(Bitmap1)
         GraphicsA = Graphics1
@@ -253,6 +254,7 @@ Friend Class FormClassRefer
             GraphicsA.DrawLine(myPen, L1, X, W1, X)
             X = X + CellHeight
         Next
+        myPen.Dispose()
         '項目印刷
         N = 11 '次の項目の開始位置
         For C = ColA To ColC
@@ -367,7 +369,8 @@ Friend Class FormClassRefer
             W = CellWidth - 2
             H = CellHeight - 2
             If P = 0 Then
-                Color = CellBackColor
+                ' The erase takes the cell's own back colour, the mark colour in the marked class.
+                If C = ACol Then Color = PosBackColor Else Color = CellBackColor
             Else
                 ColP1 = ColP
                 RowP1 = RowP
@@ -378,8 +381,10 @@ Friend Class FormClassRefer
             ' The marker is drawn into the bitmap so Paint keeps it, and also straight onto the
             ' control so it shows without a full refresh.
             GraphicsA.DrawRectangle(myPen, L, Top1, W, H) '枠線印刷
-            GraphicsA = Picture1.CreateGraphics
-            GraphicsA.DrawRectangle(myPen, L, Top1, W, H) '枠線印刷
+            Using G As Graphics = Picture1.CreateGraphics
+                G.DrawRectangle(myPen, L, Top1, W, H) '枠線印刷
+            End Using
+            myPen.Dispose()
         End If
     End Sub
     ''' <summary>

@@ -1033,7 +1033,9 @@ Friend Class FormMain
         ' MeasureString adds the same padding to every call, so the width of "AA" minus the width
         ' of "A" leaves the advance of one character. For example, 15.2 - 8.6 gives a CharWidth of
         ' 6.6.
-        CharWidth = Me.CreateGraphics.MeasureString("AA", ScreenFont).Width - Me.CreateGraphics.MeasureString("A", ScreenFont).Width
+        Using G As Graphics = Me.CreateGraphics
+            CharWidth = G.MeasureString("AA", ScreenFont).Width - G.MeasureString("A", ScreenFont).Width
+        End Using
         LineLeft = 0
         LineTop = 0
         CharLeft = -CharWidth

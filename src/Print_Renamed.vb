@@ -274,6 +274,11 @@ Module Print_Renamed
                         Case <= 7
                             Text = Space(JN0)
                         Case Else
+                            ' The count of all of the group's students, on this page or not.
+                            Kn2(K, JN1 - 7) = 0
+                            For I = 1 To kN0(K)
+                                If SenD(gP(K, I), JN1 - 7) > 0 Then Kn2(K, JN1 - 7) += 1
+                            Next I
                             Text = UInt(Kn2(K, JN1 - 7), JN0)
                     End Select
                     PrintOut(X, Y, Text) : X = X + JN0 + 1
@@ -477,7 +482,7 @@ Loop1:      Next nn
         Dim X, Y, JN1, XF, XS, nn, N0, N1, N2, N3, N4, JN0, PR As Integer
         Dim KP(20), K, PE, PS As Integer
         Dim Text As String
-        Dim Kn2(20, 50) As Integer
+        Dim Kn2(20, 50), I As Integer
         TopL = 5 : TopH = 2 : DataH = 1
         BottomL = 0 : BottomH = 0
         'グループ番号設定
@@ -605,6 +610,11 @@ Loop1:      Next nn
                         Case <= 7
                             Text = Space(JN0)
                         Case Else
+                            ' The count of all of the class's students, on this page or not.
+                            Kn2(K, JN1 - 7) = 0
+                            For I = 1 To NB(K)
+                                If SenD(StudI(K, I) Mod 10000, JN1 - 7) > 0 Then Kn2(K, JN1 - 7) += 1
+                            Next I
                             Text = UInt(Kn2(K, JN1 - 7), JN0)
                     End Select
                     PrintOut(X, Y, Text) : X += JN0 + 1

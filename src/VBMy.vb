@@ -425,6 +425,7 @@ Module VBMy
 
         ' 描画
         GraphicsA.DrawString(A, ScreenFont, mySolidBrush, CharLeft + X * CharWidth, CharTop + Y * CharHeight)
+        mySolidBrush.Dispose()
 
     End Sub
 
@@ -438,6 +439,7 @@ Module VBMy
 
         ' 描画
         GraphicsA.FillRectangle(mySolidBrush, GX1, GY1, GX2 - GX1 + 1, GY2 - GY1 + 1)
+        mySolidBrush.Dispose()
 
     End Sub
 

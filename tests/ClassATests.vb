@@ -50,6 +50,33 @@ Public Class ClassATests
             End Sub)
     End Sub
 
+    <Fact> Sub AssignWhileScrolledDownShowsTheClassTotal()
+        ShowClassA(2, 3)
+        Dim T As FormClassA = Nothing
+        Dim Size As Drawing.Size
+        Run(Sub()
+                T = Forms.FormClassA
+                Size = T.ClientSize
+                ' Two subjects fit, and the view scrolls down to subjects 3 and 4.
+                T.ClientSize = New Drawing.Size(Size.Width, T.HScroll1.Height + 4 * CharHeight + 2)
+                T.VScroll1.Value = 3
+                T.mnuDownAll.PerformClick()
+            End Sub)
+        Run(Sub()
+                ' The class's total is drawn on the second header line, over class 2's column.
+                Dim B As Drawing.Bitmap = T.GetType().GetField("Bitmap1", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(T)
+                Dim Text As Integer = 0
+                For X = 23 * CharWidth + 2 To 36 * CharWidth - 2
+                    For Y = CharHeight + 2 To 2 * CharHeight - 2
+                        If B.GetPixel(X, Y).ToArgb() <> Drawing.ColorTranslator.FromOle(HeaderBackColor).ToArgb() Then Text += 1
+                    Next
+                Next
+                T.ClientSize = Size
+                Assert.Equal(4, CSN(0, 2, 0))
+                Assert.True(Text > 0, "The class total is not drawn")
+            End Sub)
+    End Sub
+
     <Fact> Sub PatternAssignAndWithdrawAskHowMany()
         ShowClassA(2, 1)
         Run(Sub()
