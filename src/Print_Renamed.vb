@@ -756,6 +756,11 @@ exit1:  'Y方向罫線描画
     Sub SetPrint(ByVal PD As System.Drawing.Printing.PrintDocument, ByVal PreviewF As Boolean)
         Dim G As Graphics = PrinterObject.Graphics
         Dim R As RectangleF = PrinterObject.MarginBounds
+        ' The paper less its margins: on landscape paper Mono's MarginBounds takes the top and
+        ' bottom margins from its width and the left and right ones from its height.
+        With PrinterObject.PageSettings
+            If .Landscape Then R = New RectangleF(.Margins.Left, .Margins.Top, .PaperSize.Height - .Margins.Left - .Margins.Right, .PaperSize.Width - .Margins.Top - .Margins.Bottom)
+        End With
         ' A printer draws from the corner of its printable area; the preview from the paper's.
         If Not PreviewF Then R.Offset(-PrinterObject.PageSettings.HardMarginX, -PrinterObject.PageSettings.HardMarginY)
         ' Mono's printer graphics place text in points; lines and measures are in hundredths of an
