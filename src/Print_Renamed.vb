@@ -238,7 +238,6 @@ Module Print_Renamed
                                 NC = SenD(N0, JN1)
                                 If NC > 0 Then
                                     Text = UInt(NC, JN0)
-                                    Kn2(K, JN1) += 1
                                 Else
                                     Text = Space(JN0)
                                 End If
@@ -275,7 +274,6 @@ Module Print_Renamed
                             Text = Space(JN0)
                         Case Else
                             ' The count of all of the group's students, on this page or not.
-                            Kn2(K, JN1 - 7) = 0
                             For I = 1 To kN0(K)
                                 If SenD(gP(K, I), JN1 - 7) > 0 Then Kn2(K, JN1 - 7) += 1
                             Next I
@@ -583,7 +581,6 @@ Loop1:      Next nn
                                 NV = SenD(N0, JN1)
                                 If NV > 0 Then
                                     Text = UInt(NV, JN0)
-                                    Kn2(K, JN1) += 1
                                 Else
                                     Text = Space(JN0)
                                 End If
@@ -611,7 +608,6 @@ Loop1:      Next nn
                             Text = Space(JN0)
                         Case Else
                             ' The count of all of the class's students, on this page or not.
-                            Kn2(K, JN1 - 7) = 0
                             For I = 1 To NB(K)
                                 If SenD(StudI(K, I) Mod 10000, JN1 - 7) > 0 Then Kn2(K, JN1 - 7) += 1
                             Next I
