@@ -3,8 +3,6 @@ Imports System.Windows.Forms.Help
 Imports System.Windows.Forms.HelpNavigator
 
 Imports VBAll
-Imports VBMy
-Imports Class_Renamed
 
 Friend Class FormClassB
     Inherits System.Windows.Forms.Form

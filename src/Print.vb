@@ -1,4 +1,4 @@
-Module Print_Renamed
+Module Print
     Dim JP(57) As Integer '項目番号 -> データ順 変換
     Dim DataH, BottomL, TopL, JN, DataL, JL(57) As Integer
     Dim TopH, BottomH As Integer
