@@ -476,7 +476,7 @@ Friend Class FormClassB
     End Sub
 
     Private Sub DisplayCol(ByVal ColP As Integer)
-        Dim C, Column, Line, Y, Left_Renamed, Top As Integer
+        Dim C, Column, Line, Y, Left, Top As Integer
         Dim X As Integer
         Dim I As Integer
         '
@@ -489,13 +489,13 @@ Friend Class FormClassB
         Y = 1 + FixL + C * CellL
         X = FixH - 1
         '
-        Left_Renamed = LineLeft + FixWidth + C * CellWidth + 1
+        Left = LineLeft + FixWidth + C * CellWidth + 1
         ' This fills the header cell one cell height above the first student row, which is row
         ' FixH - 1.
         Top = LineTop + FixHeight - CellHeight - 1
-        Column = Left_Renamed + CellWidth - 2
+        Column = Left + CellWidth - 2
         Line = Top + CellHeight - 2
-        FillBox(Left_Renamed, Top, Column, Line, HeaderBackColor)
+        FillBox(Left, Top, Column, Line, HeaderBackColor)
         ' Space(LenName) shifts the class count so it lines up under the students' average field.
         PrintD(Y, X, HeaderForeColor, Space(LenName) + FNUF(Str(CH(ColP)), 6))
 
@@ -568,8 +568,8 @@ Friend Class FormClassB
     '
     Private Sub DrawPos(ByVal I As Integer, ByVal J As Integer, ByVal Color1 As Integer)
         ' Draw Position
-        Dim X_Renamed As Integer
-        Dim Y_Renamed As Integer
+        Dim X As Integer
+        Dim Y As Integer
         Dim Column As Integer
         Dim Line As Integer
         Dim C As Integer
@@ -584,8 +584,8 @@ Friend Class FormClassB
         End If
         C = I - ColA
         B = J - RowA
-        Y_Renamed = LineLeft + FixWidth + C * CellWidth + 1
-        X_Renamed = LineTop + FixHeight + B * CellHeight + 1
+        X = LineLeft + FixWidth + C * CellWidth + 1
+        Y = LineTop + FixHeight + B * CellHeight + 1
         Column = CellWidth - 2
         Line = CellHeight - 2
         '
@@ -593,11 +593,11 @@ Friend Class FormClassB
         If Color1 = CellBackColor And PatM = StudPat(StudI(I, J) Mod 10000) Then Color1 = If(I = BCol And J = BRow, PosBackColor, MarkBackColor)
         myPen = New System.Drawing.Pen(System.Drawing.ColorTranslator.FromOle(Color1))
         GraphicsA = Graphics1
-        GraphicsA.DrawRectangle(myPen, Y_Renamed, X_Renamed, Column, Line)
+        GraphicsA.DrawRectangle(myPen, X, Y, Column, Line)
         ' The ring goes into the bitmap so it survives a repaint and onto the control so it shows
         ' without Refresh.
         Using G As System.Drawing.Graphics = Picture1.CreateGraphics
-            G.DrawRectangle(myPen, Y_Renamed, X_Renamed, Column, Line)
+            G.DrawRectangle(myPen, X, Y, Column, Line)
         End Using
         myPen.Dispose()
 

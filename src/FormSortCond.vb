@@ -56,13 +56,10 @@ Friend Class FormSortCond
 		
 		'新しい値を格納
 		If radio.Checked Then
-			Dim SortU_Renamed As Integer
 			Dim tagValue As Integer = CInt(radio.Tag)
 			' Tag encodes slot and direction: Tag 3 gives slot 3\2+1 = 2 and direction 3 Mod 2 = 1
 			' (descending).
-			SortU_Renamed = tagValue \ 2 + 1
-			Dim SortV_Renamed As Integer = tagValue Mod 2
-			SortV(SortU_Renamed) = SortV_Renamed
+			SortV(tagValue \ 2 + 1) = tagValue Mod 2
 		End If
 		
 	End Sub

@@ -38,8 +38,8 @@ Namespace Global.VBAll
             SetKeyInt(ID, "Maximized", IIf(F.WindowState = FormWindowState.Maximized, 1, 0))
         End Sub
 
-        Public Function GetKeyInt(ByVal ID As String, ByVal Key As String, ByVal Default_Renamed As Integer) As Integer
-            Return IVal(GetSetting([Class].ProjectSubFolder, ID, Key, CStr(Default_Renamed)))
+        Public Function GetKeyInt(ByVal ID As String, ByVal Key As String, ByVal DefaultValue As Integer) As Integer
+            Return IVal(GetSetting([Class].ProjectSubFolder, ID, Key, CStr(DefaultValue)))
         End Function
 
         Public Sub SetKeyInt(ByVal ID As String, ByVal Key As String, ByVal Value As Integer)
@@ -273,14 +273,14 @@ Namespace Global.VBAll
         ''' <summary>
         ''' T becomes a whole number from Min to Max, or Default when it is not a number.
         ''' </summary>
-        Public Sub CheckTextLeave(ByRef T As String, ByVal Min As Integer, ByVal Max As Integer, ByVal Default_Renamed As Integer)
+        Public Sub CheckTextLeave(ByRef T As String, ByVal Min As Integer, ByVal Max As Integer, ByVal DefaultValue As Integer)
             Dim N As Integer
             If IsNumeric(T) Then
                 N = IVal(T)
                 If N < Min Then N = Min
                 If N > Max Then N = Max
             Else
-                N = Default_Renamed
+                N = DefaultValue
             End If
             T = CStr(N)
         End Sub
