@@ -321,7 +321,7 @@ Module ClassDivision
     '　CH、J 　：作業変数
     '　NT：パターン人数の総合計
     Private Sub CalcN()
-        Dim CH, I, J As Integer
+        Dim CH, J As Integer
         Dim TN(1000) As Integer
         'クラス所属のないパターンの人数を計算する
         NT = 0
@@ -515,7 +515,7 @@ LOOPEND:
         ' The local NS hides the module-level option count inside MakeClass; here it holds the
         ' number of students found with pattern PX, and it is later capped at that pattern's total
         ' class quota.
-        Dim T, H, AveX, NS As Integer
+        Dim H, NS As Integer
         Dim Ao(1000), Av(1000), A(20) As Integer
         Dim DN(1), DV(1) As Integer
         Dim U As String = ""
@@ -631,7 +631,7 @@ LOOPEND:
     'ソートキーの優先順に比較する。
     '〔ふりがな〕の中に使用できない文字が含まれていた場合はメッセージを表示する
     Public Sub SortStud()
-        Dim CX, IX, JX, IY, JY, I, J As Integer
+        Dim CX, IX, JX, IY, I As Integer
         ' SortUX has slots 1 to 3, so at most three sort keys are possible.
         Dim SortUX(3) As Integer
         Dim SS, TT As String
@@ -1190,7 +1190,7 @@ LOOPC:
     '　H1、I、U　：作業変数
     Private Sub Furigana()
         Dim Tw As String, Tf As String, Tu As String
-        Dim Te, H1, I, T, U As Integer
+        Dim Te, H1, I, U As Integer
         Dim [IN](255) As Integer
         Dim TA As String
         '（半角カタカナコード変換の為の配列作成）
@@ -1368,7 +1368,7 @@ LOOPEND:
 
     'クラス分け後のデータからクラスAの人数を作り直す
     Public Sub ReMakeClassA()
-        Dim CX, I, IX, IZ, H, I1, I2 As Integer
+        Dim CX, I, IX, IZ, I1, I2 As Integer
         ' CSN and CPN are rebuilt from the class lists, then ArrangeData gives PatN and RSN.
         Array.Clear(CSN, 0, CSN.Length)
         Array.Clear(CPN, 0, CPN.Length)

@@ -9,7 +9,7 @@ Module Edit
 
         Dim F1 As FormData
 		Dim Row1, Row2, Col1, Col2 As Integer
-		Dim Ra, Ca, Rb, Cb, Sa, Sb, I, I1, I2, I3 As Integer
+		Dim Ra, Ca, Sa, Sb, I, I1 As Integer
 		Dim Ta, Tb As String
 		
         F1 = FormDataA(ActiveFormDataNo)
@@ -232,7 +232,7 @@ Module Edit
 
 
     Public Sub UnDo()
-        Dim QW, Row1, Col1, I, Row2, Col2 As Integer
+        Dim QW, Row1, Col1, Row2, Col2 As Integer
         Dim A As String = ""
         Dim B As String = ""
         Dim W As Integer
@@ -303,7 +303,7 @@ Module Edit
 
     Public Sub ReDo()
 
-        Dim QW, Row1, Col1, I, Row2, Col2 As Integer
+        Dim QW, Row1, Col1, Row2, Col2 As Integer
         Dim A As String = ""
         Dim B As String = ""
         Dim W As Integer
@@ -673,7 +673,6 @@ End Sub
 
     End Sub
     Public Sub GetDataAll()
-        Dim F1 As FormData
         Dim I As Integer
         For I = 1 To 4
             Call GetData(I)
@@ -684,7 +683,6 @@ End Sub
         Dim F1 As FormData
         Dim I, J, K As Integer
         Dim IA(3) As Integer
-        Dim Kana, Kanji, SA As String
         F1 = FormDataA(QW)
         Select Case QW
             Case 1
@@ -772,8 +770,7 @@ End Sub
 
     Public Sub GetData(ByVal QW As Integer)
         Dim F1 As FormData
-        Dim I, J, K, J1, J2, KL, JN, D, SB As Integer
-        Dim ZW, DA As String
+        Dim I, J, J1, SB As Integer
 
         F1 = FormDataA(QW)
         ' Unchanged grids are skipped, so the stored tables are only overwritten by edited data.
@@ -852,7 +849,7 @@ End Sub
     Public Function GetDataN(ByVal QW As Integer) As Integer
 
         Dim F1 As FormData
-        Dim I, J, K, L As Integer
+        Dim I, J As Integer
 
         F1 = FormDataA(QW)
         ' Returns the last row with any nonblank cell, counting blank rows above it. An empty grid
@@ -875,7 +872,7 @@ End Sub
     ''' </summary>
     Private Function GetNC(ByVal NE As Integer) As Integer
 
-        Dim J, K, L, SB As Integer
+        Dim J As Integer
 
         If NE < NC Then
             For J = NC To NE + 1 Step -1
@@ -890,7 +887,7 @@ End Sub
     End Function
     Private Function GetNS(ByVal NE As Integer) As Integer
 
-        Dim J, K, L, SB As Integer
+        Dim J As Integer
 
         If NE < NS Then
             For J = NS To NE + 1 Step -1

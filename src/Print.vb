@@ -36,7 +36,7 @@ Module Print
     ''' </summary>
     Private Sub PrintDataBase()
         Dim XH(57), Y1 As Single
-        Dim nn, n1, n2, JN1, JN2, PC As Integer
+        Dim nn, n1, n2, JN1, PC As Integer
         Dim Text1 As String
         Dim F As FormData = FormDataA(ActiveFormDataNo)
         '列番号設定
