@@ -13,7 +13,7 @@ Module ClassDivision
     'ソート（生徒数の少ない順）
     Public Sub MakeAuto()
         Dim H, I, J, CX, CH, T As Integer
-        Dim CSF(20), CSNW(20) As Integer
+        Dim CSF(MC), CSNW(MC) As Integer
         For T = 1 To NP
             'パターン番号順に取り出す
             H = PatN(T)
@@ -322,7 +322,7 @@ Module ClassDivision
     '　NT：パターン人数の総合計
     Private Sub CalcN()
         Dim CH, J As Integer
-        Dim TN(1000) As Integer
+        Dim TN(MP) As Integer
         'クラス所属のないパターンの人数を計算する
         NT = 0
         For J = 1 To NP
@@ -516,7 +516,7 @@ LOOPEND:
         ' number of students found with pattern PX, and it is later capped at that pattern's total
         ' class quota.
         Dim H, NS As Integer
-        Dim Ao(1000), Av(1000), A(20) As Integer
+        Dim Ao(MNow), Av(MNow), A(MC) As Integer
         Dim DN(1), DV(1) As Integer
         Dim U As String = ""
         'クラス分けデータを消去
@@ -667,8 +667,8 @@ LOOPEND:
                         ' key value is ignored.
                         If V < 7 Then '生徒データ
                             ' Mod 10000 removes the pin flag.
-                            SS = StudD(StudI(CX, JX) Mod 10000, SortUX(I))
-                            TT = StudD(StudI(CX, IY) Mod 10000, SortUX(I))
+                            SS = StudD(StudI(CX, JX) Mod FixBase, SortUX(I))
+                            TT = StudD(StudI(CX, IY) Mod FixBase, SortUX(I))
                             If SortV(I) = 0 Then '昇順
                                 If SS < TT Then
                                     GoTo LOOPC
@@ -685,8 +685,8 @@ LOOPEND:
                                 End If
                             End If
                         ElseIf V = 7 Then      'パターン番号
-                            W = StudPat(StudI(CX, JX) Mod 10000)
-                            U = StudPat(StudI(CX, IY) Mod 10000)
+                            W = StudPat(StudI(CX, JX) Mod FixBase)
+                            U = StudPat(StudI(CX, IY) Mod FixBase)
                             If SortV(I) = 0 Then '昇順
                                 If W < U Then
                                     GoTo LOOPC
@@ -783,10 +783,10 @@ LOOPC:
     Public Sub FixStd(ByVal C As Integer, ByVal I As Integer)
         ' Values of 10000 and above mark a pinned student, and Mod 10000 recovers the index, so
         ' student numbers must stay below 10000.
-        If StudI(C, I) < 10000 Then
-            StudI(C, I) = StudI(C, I) + 10000 '固定
+        If StudI(C, I) < FixBase Then
+            StudI(C, I) = StudI(C, I) + FixBase '固定
         Else
-            StudI(C, I) = StudI(C, I) - 10000 '解除
+            StudI(C, I) = StudI(C, I) - FixBase '解除
         End If
     End Sub
 
@@ -910,7 +910,7 @@ LOOPC:
     'クラスデータから消去
     Private Sub AveDel(ByVal C As Integer, ByVal I As Integer)
         Dim J As Integer
-        J = StudI(C, I) Mod 10000
+        J = StudI(C, I) Mod FixBase
         ' A mark of -1 means none and is left out of the total. The average becomes 0 once no
         ' marked student remains.
         If StudAve(J) >= 0 Then
@@ -926,7 +926,7 @@ LOOPC:
     'クラスデータに追加
     Private Sub AveAdd(ByVal C As Integer, ByVal I As Integer)
         Dim J As Integer
-        J = StudI(C, I) Mod 10000
+        J = StudI(C, I) Mod FixBase
         If StudAve(J) >= 0 Then
             AT(C) = AT(C) + StudAve(J)
             AN(C) = AN(C) + 1
@@ -1243,19 +1243,19 @@ LOOPEND:
         Dim Dx As DataGridView
         '作業変数
         '　C、I　：カウンター
-        For I = 1 To 1000
+        For I = 1 To MNow
             StudD(I, 7) = ""
         Next
         '新しいNoの入力
         For C = 1 To NC
             For I = 1 To NB(C)
-                StudD(StudI(C, I) Mod 10000, 7) = MakeNewNo(C, I)
+                StudD(StudI(C, I) Mod FixBase, 7) = MakeNewNo(C, I)
             Next I
         Next
         'フォームに表示
         FormDataA(4).Show()
         Dx = FormDataA(4).DataGridView1
-        For I = 1 To 1000
+        For I = 1 To MNow
             ' Grid row I-1 shows student I, and cell index 6 holds field 7.
             Dx.Rows(I - 1).Cells(6).Value = StudD(I, 7)
         Next
@@ -1274,7 +1274,7 @@ LOOPEND:
     Public Sub Adjust()
         Dim I, CX, T, H, A, B, C As Integer
         Dim U, J, K, D, W, CY, EX, X, Y, CZ, CW, CHG As Integer
-        Dim IX(20) As Integer
+        Dim IX(MC) As Integer
         FormMain.Cursor = Cursors.WaitCursor
         Do
             CHG = 0
@@ -1297,7 +1297,7 @@ LOOPEND:
                 'クラス平均の差を小さくする為の交換
                 For T = 1 To NB(CX)
                     A = StudI(CX, T)
-                    If A < 10000 Then
+                    If A < FixBase Then
                         B = StudPat(A)
                         CY = StudAve(A)
                         If CY >= 0 Then
@@ -1309,7 +1309,7 @@ LOOPEND:
                                 If CH(CX) = CH(C) Then Exit For
                                 For J = 1 To NB(C)
                                     W = StudI(C, J)
-                                    If W < 10000 Then
+                                    If W < FixBase Then
                                         D = StudPat(W)
                                         EX = StudAve(W)
                                         '同一パターンの生徒同士で交換する
@@ -1374,7 +1374,7 @@ LOOPEND:
         Array.Clear(CPN, 0, CPN.Length)
         For CX = 1 To NC
             For I = 1 To NB(CX)
-                IX = StudI(CX, I) Mod 10000
+                IX = StudI(CX, I) Mod FixBase
                 IZ = StudPat(IX)
                 CPN(CX, IZ) = CPN(CX, IZ) + 1
                 I1 = Val(Left(Pat(IZ), 1)) + 1

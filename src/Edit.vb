@@ -913,7 +913,7 @@ End Sub
             For J = 1 To NB(I)
                 ' Only the lower four digits of StudI index StudAve. Negative averages are left
                 ' out of the mean.
-                K = StudI(I, J) Mod 10000
+                K = StudI(I, J) Mod FixBase
                 If StudAve(K) >= 0 Then
                     AT(I) = AT(I) + StudAve(K)
                     AN(I) = AN(I) + 1

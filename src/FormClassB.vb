@@ -268,7 +268,7 @@ Friend Class FormClassB
             Case 3
                 BCol = C1
                 BRow = R1
-                PatM = StudPat(StudI(C1, R1) Mod 10000)
+                PatM = StudPat(StudI(C1, R1) Mod FixBase)
                 DisplayData()
                 '
             Case 4
@@ -336,7 +336,7 @@ Friend Class FormClassB
         Dim C1 As Integer
         Dim I1 As Integer
         ' Y1 is indexed by student number, so student numbers and NNow must stay within 0 to 1000.
-        Dim Y1 As Boolean() = New Boolean(1000) {}
+        Dim Y1 As Boolean() = New Boolean(MNow) {}
         '
         pumStudInsert.Enabled = True
         pumStudDelete.Enabled = True
@@ -362,7 +362,7 @@ Friend Class FormClassB
             pumStudFix.Enabled = False
             pumStudUnFix.Visible = False
         Else
-            If StudI(C1, I1) < 10000 Then
+            If StudI(C1, I1) < FixBase Then
                 pumStudFix.Visible = True
                 pumStudFix.Enabled = True
                 pumStudUnFix.Visible = False
@@ -384,7 +384,7 @@ Friend Class FormClassB
         If pumStudInsert.Enabled Then
             For C1 = 1 To NC
                 For I1 = 1 To NB(C1)
-                    Y1(StudI(C1, I1) Mod 10000) = True
+                    Y1(StudI(C1, I1) Mod FixBase) = True
                 Next
             Next
             pumStudInsert.DropDownItems.Clear()
@@ -526,7 +526,7 @@ Friend Class FormClassB
         Line = LineTop + FixHeight + R * CellHeight + 1
         Column2 = Column + CellWidth - 2
         Line2 = Line + CellHeight - 2
-        If PatM = StudPat(StudI(ColP, RowP) Mod 10000) Then
+        If PatM = StudPat(StudI(ColP, RowP) Mod FixBase) Then
             If ColP = BCol And RowP = BRow Then
                 BackColor = PosBackColor
             Else
@@ -537,7 +537,7 @@ Friend Class FormClassB
         End If
         ' A StudI value of 10000 or more marks a half-fixed student. The student index is the
         ' value Mod 10000, and 0 means an empty slot.
-        If StudI(ColP, RowP) < 10000 Then
+        If StudI(ColP, RowP) < FixBase Then
             ForeColor = CellForeColor
         Else
             ForeColor = StudFixForeColor
@@ -552,7 +552,7 @@ Friend Class FormClassB
         Dim X As Integer
         X = StudI(C, I)
         If X > 0 Then
-            X = X Mod 10000
+            X = X Mod FixBase
             ST = UStr(StudD(X, 2), LenName)
             If StudAve(X) >= 0 Then
                 ST = ST & FNUF(Str(StudAve(X)), 6)
@@ -590,7 +590,7 @@ Friend Class FormClassB
         Line = CellHeight - 2
         '
         ' The erase takes the cell's own back colour, the mark colours of the marked pattern.
-        If Color1 = CellBackColor And PatM = StudPat(StudI(I, J) Mod 10000) Then Color1 = If(I = BCol And J = BRow, PosBackColor, MarkBackColor)
+        If Color1 = CellBackColor And PatM = StudPat(StudI(I, J) Mod FixBase) Then Color1 = If(I = BCol And J = BRow, PosBackColor, MarkBackColor)
         myPen = New System.Drawing.Pen(System.Drawing.ColorTranslator.FromOle(Color1))
         GraphicsA = Graphics1
         GraphicsA.DrawRectangle(myPen, X, Y, Column, Line)
@@ -689,7 +689,7 @@ Friend Class FormClassB
             ST = ST & Str(NowB)
             For C = 1 To NC
                 ' An empty slot has StudI 0, so its cell shows StudD(0, 2).
-                ST = ST & vbTab & StudD(StudI(C, NowB) Mod 10000, 2)
+                ST = ST & vbTab & StudD(StudI(C, NowB) Mod FixBase, 2)
             Next C
             ST = ST & vbCrLf
         Next NowB

@@ -32,7 +32,7 @@ Friend Class FormClassRefer
     Dim CellHeight As Integer        '垂直方向のセルの幅 pixel
     Dim FixHeight As Integer        '項目表示領域の垂直幅 pixel
 
-    Dim CSN(2, 20, 50) As Integer
+    Dim CSN(2, MC, MS) As Integer
     Dim Bitmap1 As New Bitmap(1, 1)
     Dim Graphics1 As Graphics = Graphics.FromImage(Bitmap1)
 
@@ -479,7 +479,7 @@ ByRef C As Integer, ByRef S As Integer)
         Dim P As Integer
         Dim P1 As Integer
         ' Only the last four digits of the student number index StudPat.
-        Num = StudI(C, I) Mod 10000
+        Num = StudI(C, I) Mod FixBase
         P = StudPat(Num)
         ' The first character of the student's pattern picks the group: "0" gives P1 = 1 and "1"
         ' gives P1 = 2. Any other digit is outside CSN's first bound of 2. Characters 2 to NS+1

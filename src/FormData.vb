@@ -36,7 +36,7 @@ Friend Class FormData
 
         Select Case FormNo
             Case 1   '旧クラス
-                MMax = 20
+                MMax = MC
                 JN = 2
                 NoF = True
                 ColA(0) = 4 : ColA(1) = 4 : ColA(2) = 5
@@ -44,7 +44,7 @@ Friend Class FormData
                 MESG = "クラス,記号"
                 HelpA = "OldClass"
             Case 2   '新クラス
-                MMax = 20
+                MMax = MC
                 JN = 2
                 NoF = True
                 ColA(0) = 4 : ColA(1) = 4 : ColA(2) = 5
@@ -52,7 +52,7 @@ Friend Class FormData
                 MESG = "クラス,記号"
                 HelpA = "NewClass"
             Case 3   '選択科目
-                MMax = 50
+                MMax = MS
                 JN = 1
                 NoF = True
                 ColA(0) = 4 : ColA(1) = 8
@@ -60,7 +60,7 @@ Friend Class FormData
                 MESG = "科目"
                 HelpA = "Subject"
             Case 4    '生徒
-                MMax = 1000
+                MMax = MNow
                 ' Seven fixed columns plus NS more. ColA holds indexes 0 to 57, so JN must not
                 ' exceed 57.
                 JN = 7 + NS

@@ -11,14 +11,14 @@ Friend Class FormDataRefer
     ''' Slot 0 holds the pinned student (0 means none); slots 1..NE hold the listed students. All
     ''' values are student indices.
     ''' </summary>
-    Dim ReferP(1000) As Integer
+    Dim ReferP(MNow) As Integer
     ''' <summary>
     ''' These arrays are indexed by student index, not by row.
     ''' </summary>
-    Dim StdC(1000) As Integer
-    Dim StdI(1000) As Integer
-    Dim SNo(1000) As Integer
-    Dim NewNo(1000) As String
+    Dim StdC(MNow) As Integer
+    Dim StdI(MNow) As Integer
+    Dim SNo(MNow) As Integer
+    Dim NewNo(MNow) As String
 
     '------------------------------------------------------------------------------------------------------------------------------------------*
     '   フォーム　ロードとクリア
@@ -372,7 +372,7 @@ Friend Class FormDataRefer
                 K = K + 1
                 ' Only the last four decimal digits are kept as the student index, e.g. 20015
                 ' gives 15. It must stay within the 1000-slot arrays.
-                ReferP(K) = StudI(C, I) Mod 10000
+                ReferP(K) = StudI(C, I) Mod FixBase
                 StdC(ReferP(K)) = C
                 StdI(ReferP(K)) = I
                 NewNo(ReferP(K)) = MakeNewNo(C, I)

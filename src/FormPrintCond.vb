@@ -346,7 +346,7 @@ Friend Class FormPrintCond
         Dim d2 As FormData
         Dim KKF As Boolean
         Dim NCount() As Integer
-        ReDim NCount(20)
+        ReDim NCount(MC)
 
         'データスタイル
         If optStyleData.Checked Then
@@ -421,8 +421,8 @@ Friend Class FormPrintCond
                                 NCount(j) = NCount(j) + 1
                                 ' The limit is 50 students per class; the first class to exceed it
                                 ' stops the check with its own message.
-                                If NCount(j) > 50 Then
-                                    MsgOkE("クラス（" & KName(j, 0) & "）の人数が" & Str(50) & "人を超えています。")
+                                If NCount(j) > MN Then
+                                    MsgOkE("クラス（" & KName(j, 0) & "）の人数が" & Str(MN) & "人を超えています。")
                                     ' Returning 0 here makes GetOption show no second message, and
                                     ' OkF is still False from the reset above, so nothing is
                                     ' printed.

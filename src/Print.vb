@@ -110,9 +110,9 @@ Module Print
     Private Sub PrintDataClass()
         Dim NC As Integer
         Dim X, Y, JN1, XF, XS, nn, N0, N1, N2, N3, N4, JN0, PR As Integer
-        Dim KP(20), K, PE, PS As Integer
+        Dim KP(MC), K, PE, PS As Integer
         Dim Text As String
-        Dim gP(20, 50), kN0(20), Kn2(20, 50) As Integer
+        Dim gP(MC, MN), kN0(MC), Kn2(MC, MS) As Integer
         Dim I, AveT, AveN As Integer
         TopL = 5 : TopH = 2 : DataH = 1
         BottomL = 0 : BottomH = 0
@@ -292,8 +292,8 @@ Module Print
     ''' </summary>
     Private Sub PrintPatN()
         Dim X, nn, nj, nt, Y, N0, N2, N1, N4, NS1, NS0, NS2 As Integer
-        Dim Pata(1000), Text As String
-        Dim Kn(1000), SS(50) As Integer
+        Dim Pata(MP), Text As String
+        Dim Kn(MP), SS(MS) As Integer
         SName(0, 0) = "性別"
         JN = 0
         For nn = 0 To NS
@@ -478,9 +478,9 @@ Loop1:      Next nn
         'B:クラス毎の全生徒: 科目（教科）が第1次元
         Dim NV, KC As Integer
         Dim X, Y, JN1, XF, XS, nn, N0, N1, N2, N3, N4, JN0, PR As Integer
-        Dim KP(20), K, PE, PS As Integer
+        Dim KP(MC), K, PE, PS As Integer
         Dim Text As String
-        Dim Kn2(20, 50), I As Integer
+        Dim Kn2(MC, MS), I As Integer
         TopL = 5 : TopH = 2 : DataH = 1
         BottomL = 0 : BottomH = 0
         'グループ番号設定
@@ -563,7 +563,7 @@ Loop1:      Next nn
                 K = KP(N4)
                 ' Only the low four decimal digits index the student, so 30125 gives 125. A result
                 ' of 0 marks an empty slot.
-                N0 = StudI(K, N1) Mod 10000
+                N0 = StudI(K, N1) Mod FixBase
                 If N0 > 0 Then
                     For N3 = 1 To JN
                         JN1 = JP(N3) : JN0 = JL(N3)
@@ -609,7 +609,7 @@ Loop1:      Next nn
                         Case Else
                             ' The count of all of the class's students, on this page or not.
                             For I = 1 To NB(K)
-                                If SenD(StudI(K, I) Mod 10000, JN1 - 7) > 0 Then Kn2(K, JN1 - 7) += 1
+                                If SenD(StudI(K, I) Mod FixBase, JN1 - 7) > 0 Then Kn2(K, JN1 - 7) += 1
                             Next I
                             Text = UInt(Kn2(K, JN1 - 7), JN0)
                     End Select

@@ -67,12 +67,8 @@ Module VBMy
 	Public AT(MC) As Integer ' 低位の総数
 	Public AN(MC) As Integer ' 並び順位の事なる数
 	Public CH(MC) As Integer ' 学年順位の事なる数
-	Public NB(20) As Integer ' クラスの人数
-	''' <summary>
-	''' The bounds 20 and 50 are the same values as MC and MN but are not tied to them. Change them
-	''' together.
-	''' </summary>
-	Public StudI(20, 50) As Integer ' 個人番号から出席番号への変換
+	Public NB(MC) As Integer ' クラスの人数
+	Public StudI(MC, MN) As Integer ' 個人番号から出席番号への変換
 	Public DataW(MD) As String
     Public SortU(3) As Integer
 	Public SortV(3) As Integer
