@@ -213,7 +213,7 @@ Module ClassDivision
         ' back to 100.
         DoMenu(DoIndex) = -DoMenu(DoIndex)
         DoIndex = DoIndex - 1
-        If DoIndex < 0 Then DoIndex = 100
+        If DoIndex < 0 Then DoIndex = DoMax
         FormMain.SetMenuDo()
         '画面の表示
         ShowFormClassA()
@@ -430,7 +430,7 @@ LOOPEND:
         For I = 1 To NNow
             'パターン化
             If SenN(I) > 0 Then
-                If StudD(I, 4) = "女" Then
+                If StudD(I, pSei) = "女" Then
                     W = "1"
                 Else
                     W = "0"
@@ -852,7 +852,7 @@ LOOPC:
         'ファイルを記録ありモードにする。
         DoMenu(DoIndex) = -DoMenu(DoIndex)
         DoIndex = DoIndex - 1
-        If DoIndex < 0 Then DoIndex = 100
+        If DoIndex < 0 Then DoIndex = DoMax
         FormMain.SetMenuDo()
         '画面の表示
         ShowFormClassB()
@@ -1154,13 +1154,13 @@ LOOPC:
         StudAve(0) = -1
         For I = 1 To NNow
             '男女の設定
-            If StudD(I, 4) = "女" Then
+            If StudD(I, pSei) = "女" Then
                 SenD(I, 0) = 1
             Else
                 SenD(I, 0) = 0
             End If
             '成績の設定
-            W = StudD(I, 5)
+            W = StudD(I, pMark)
             If W > "" Then
                 ' Marks are stored times ten, so "72.5" becomes 725; a blank gives -1.
                 StudAve(I) = Val(W) * 10
@@ -1205,7 +1205,7 @@ LOOPC:
         OkF = True
         For H1 = 1 To NNow
             'ふりがなを半角カタカナに変える
-            Tw = StudD(H1, 3)
+            Tw = StudD(H1, pFuri)
             Tw = StrConv(Tw, VbStrConv.Katakana, 0)
             Tw = StrConv(Tw, VbStrConv.Narrow, 0)
             U = Len(Tw)
@@ -1233,7 +1233,7 @@ LOOPC:
             Next
 LOOPEND:
             'ソート用のデータを作成
-            StudD(H1, 0) = Tf & vbNullChar & Tu
+            StudD(H1, pKana) = Tf & vbNullChar & Tu
         Next H1
     End Sub
 
@@ -1244,12 +1244,12 @@ LOOPEND:
         '作業変数
         '　C、I　：カウンター
         For I = 1 To MNow
-            StudD(I, 7) = ""
+            StudD(I, pNewNo) = ""
         Next
         '新しいNoの入力
         For C = 1 To NC
             For I = 1 To NB(C)
-                StudD(StudI(C, I) Mod FixBase, 7) = MakeNewNo(C, I)
+                StudD(StudI(C, I) Mod FixBase, pNewNo) = MakeNewNo(C, I)
             Next I
         Next
         'フォームに表示
@@ -1257,7 +1257,7 @@ LOOPEND:
         Dx = FormDataA(4).DataGridView1
         For I = 1 To MNow
             ' Grid row I-1 shows student I, and cell index 6 holds field 7.
-            Dx.Rows(I - 1).Cells(6).Value = StudD(I, 7)
+            Dx.Rows(I - 1).Cells(6).Value = StudD(I, pNewNo)
         Next
         Dx = Nothing
         WriteF = True

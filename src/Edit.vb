@@ -258,7 +258,7 @@ Module Edit
         ' GetDo must run before DoIndex moves, because it reads the current slot.
         DoMenu(DoIndex) = -DoMenu(DoIndex)
         DoIndex = DoIndex - 1
-        If DoIndex < 0 Then DoIndex = 100
+        If DoIndex < 0 Then DoIndex = DoMax
 
         WriteF = True
         F1 = FormDataA(QW)
@@ -313,7 +313,7 @@ Module Edit
         ' The index is advanced before reading, so redo replays the slot just after the last
         ' applied edit.
         DoIndex = DoIndex + 1
-        If DoIndex > 100 Then
+        If DoIndex > DoMax Then
             DoIndex = 0
         End If
         DoMenu(DoIndex) = -DoMenu(DoIndex)
@@ -469,7 +469,7 @@ End Sub
         Dim W As Integer
 
         DoIndex = DoIndex + 1
-        If DoIndex > 100 Then
+        If DoIndex > DoMax Then
             DoIndex = 0
         End If
         DoMenu(DoIndex) = PW

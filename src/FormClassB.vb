@@ -394,7 +394,7 @@ Friend Class FormClassB
                 If Not Y1(I1) Then
                     Dim MenuStud As System.Windows.Forms.ToolStripMenuItem
                     NUpStud = NUpStud + 1
-                    MenuStud = CType(pumStudInsert.DropDownItems.Add(StudD(I1, 2)),  _
+                    MenuStud = CType(pumStudInsert.DropDownItems.Add(StudD(I1, pName)),  _
                         System.Windows.Forms.ToolStripMenuItem)
                     ' The Tag is the index into UpStudPos, which MenuStud_Click maps back to the
                     ' student number.
@@ -553,13 +553,13 @@ Friend Class FormClassB
         X = StudI(C, I)
         If X > 0 Then
             X = X Mod FixBase
-            ST = UStr(StudD(X, 2), LenName)
+            ST = UStr(StudD(X, pName), LenName)
             If StudAve(X) >= 0 Then
                 ST = ST & FNUF(Str(StudAve(X)), 6)
             Else
                 ST = ST & Space(6)
             End If
-            ST = ST & UStr(StudD(X, 6), LenAux)
+            ST = ST & UStr(StudD(X, pAux), LenAux)
         Else
             ST = Space(DataL)
         End If
@@ -689,7 +689,7 @@ Friend Class FormClassB
             ST = ST & Str(NowB)
             For C = 1 To NC
                 ' An empty slot has StudI 0, so its cell shows StudD(0, 2).
-                ST = ST & vbTab & StudD(StudI(C, NowB) Mod FixBase, 2)
+                ST = ST & vbTab & StudD(StudI(C, NowB) Mod FixBase, pName)
             Next C
             ST = ST & vbCrLf
         Next NowB

@@ -1005,7 +1005,7 @@ Friend Class FormMain
         'リドゥは負の値
         No = DoIndex + 1
         ' The undo ring runs from 0 to 100, so the slot after 100 wraps to 0.
-        If No > 100 Then No = 0
+        If No > DoMax Then No = 0
         No = DoMenu(No)
 
         ' A negative entry in the next slot is a step that was undone and can be redone. Its name

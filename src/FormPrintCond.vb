@@ -413,7 +413,7 @@ Friend Class FormPrintCond
                     '最大クラス人数チェック
                     'クラスIDをカウント
                     For i = 1 To NNow
-                        S = StudD(i, 1)
+                        S = StudD(i, pSeki)
                         For j = 1 To NK
                             ' The class ID is matched as a prefix of StudD(i, 1), so one student
                             ' can be counted for several classes whose IDs share a prefix.

@@ -120,7 +120,7 @@ Module Print
         For N1 = 1 To NNow
             ' A student lands in every group whose KName(K, 1) is a prefix of StudD(N1, 1). gP(K,
             ' i) holds the i-th student of group K, and 0 means none.
-            Text = StudD(N1, 1)
+            Text = StudD(N1, pSeki)
             For K = 1 To NK
                 If Left(Text, Len(KName(K, 1))) = KName(K, 1) Then
                     kN0(K) += 1 : gP(K, kN0(K)) = N1
