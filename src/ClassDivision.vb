@@ -512,10 +512,9 @@ LOOPEND:
     '　クラス分けされた合計がノルマと合わなければエラー
     Public Sub MakeClass()
         Dim I, CX, CY, J, K, PU, PX, PY, C As Integer
-        ' The local NS hides the module-level option count inside MakeClass; here it holds the
-        ' number of students found with pattern PX, and it is later capped at that pattern's total
+        ' NA is the number of students found with pattern PX, later capped at that pattern's total
         ' class quota.
-        Dim H, NS As Integer
+        Dim H, NA As Integer
         Dim Ao(MNow), Av(MNow), A(MC) As Integer
         Dim DN(1), DV(1) As Integer
         Dim U As String = ""
@@ -527,20 +526,20 @@ LOOPEND:
         DN(1) = NC : DV(1) = -1
         For PX = 1 To NP
             'パターン番号のデータを読み込みAo()に個別にデータの番号を入れる
-            NS = 0
+            NA = 0
             For I = 1 To NNow
                 If PX = StudPat(I) Then
-                    NS = NS + 1
-                    Ao(NS) = I
-                    Av(NS) = StudAve(I)
+                    NA = NA + 1
+                    Ao(NA) = I
+                    Av(NA) = StudAve(I)
                 End If
             Next
-            If NS > 0 Then
+            If NA > 0 Then
                 ' Selection sort by mark, highest first, so the walk hands out students in mark
                 ' order.
-                For CX = 1 To NS - 1
+                For CX = 1 To NA - 1
                     H = CX
-                    For CY = CX + 1 To NS
+                    For CY = CX + 1 To NA
                         If Av(H) < Av(CY) Then
                             H = CY
                         End If
@@ -554,19 +553,19 @@ LOOPEND:
                     A(C) = CPN(C, PX)
                     PY = PY + A(C)
                 Next
-                If NS <> PY Then
+                If NA <> PY Then
                     U = U & "パターン番号" & Str(PX) & "の人数が合いません。" & vbCrLf
-                    If PY < NS Then
+                    If PY < NA Then
                         ' A pattern with no quota in any class is skipped entirely.
                         If PY = 0 Then GoTo LOOPEND
-                        ' Capping NS at the quota total means the class walk below always finds a
+                        ' Capping NA at the quota total means the class walk below always finds a
                         ' class with quota left for every student; without the cap LOOPA would
                         ' never end. Only the PY best-marked students of the pattern are placed.
-                        NS = PY
+                        NA = PY
                     End If
                 End If
                 CY = 1
-                CX = NS + 1
+                CX = NA + 1
                 ' Odd pattern numbers start at class 1 and move up; even ones start at class NC
                 ' and move down. Each parity keeps its own start and direction from one pattern to
                 ' the next.

@@ -64,7 +64,7 @@ Friend Class FormSetClassB
 
 #Region "ロストフォーカス等でテキストの整合性チェックを行ない必要に応じて修正"
 
-    Private Sub Combo1_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbName.Leave, cmbAux.Leave
+    Private Sub cmb_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbName.Leave, cmbAux.Leave
 
         '【ロストフォーカス等でテキストの整合性チェックを行ない必要に応じて修正】
         With CType(eventSender, System.Windows.Forms.ComboBox)                                      'eventSender確定

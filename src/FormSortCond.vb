@@ -51,7 +51,7 @@ Friend Class FormSortCond
 		Call btnDelete_Click(btnDelete, New System.EventArgs())
 	End Sub
 	
-	Private Sub Option1_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optSortUp1.CheckedChanged, optSortUp2.CheckedChanged, optSortUp3.CheckedChanged, optSortDown1.CheckedChanged, optSortDown2.CheckedChanged, optSortDown3.CheckedChanged
+	Private Sub optSort_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optSortUp1.CheckedChanged, optSortUp2.CheckedChanged, optSortUp3.CheckedChanged, optSortDown1.CheckedChanged, optSortDown2.CheckedChanged, optSortDown3.CheckedChanged
 		Dim radio As System.Windows.Forms.RadioButton = CType(eventSender, System.Windows.Forms.RadioButton)
 		
 		'新しい値を格納
