@@ -431,31 +431,28 @@ Friend Class FormClassB
     End Sub
     '
     Private Sub DrawFrame()  ' Draw a frame of main display
-        Dim J1, I, X, Y, MR, MB, ML As Integer
+        Dim J1, I, W, H, MR, MB, ML As Integer
         Dim Line6 As Integer = LineTop
         Dim Column1 As Integer = LineLeft
         CellWidth = CellL * CharWidth
         CellHeight = CellH * CharHeight
         FixWidth = FixL * CharWidth
         FixHeight = FixH * CharHeight
-        ' Y is the total grid width and X the total height, counting the extra partly visible
-        ' column and row.
-        Y = FixWidth + (ColC - ColA + 1) * CellWidth
-        X = FixHeight + (RowC - RowA + 1) * CellHeight
-        MR = Column1 + Y
-        ML = Line6 + X
+        W = FixWidth + (ColC - ColA + 1) * CellWidth
+        H = FixHeight + (RowC - RowA + 1) * CellHeight
+        ML = Line6 + H
         MR = Column1 + FixWidth
         MB = Line6 + FixHeight
-        FillBox(Column1, Line6, CInt(Column1 + Y), CInt(Line6 + FixHeight), HeaderBackColor)
-        FillBox(Column1, Line6, CInt(Column1 + FixWidth), CInt(Line6 + X), HeaderBackColor)
+        FillBox(Column1, Line6, Column1 + W, Line6 + FixHeight, HeaderBackColor)
+        FillBox(Column1, Line6, Column1 + FixWidth, Line6 + H, HeaderBackColor)
         myPen = New System.Drawing.Pen(System.Drawing.ColorTranslator.FromOle(LineColor))
-        GraphicsA.DrawRectangle(myPen, Column1, Line6, Y, X)
+        GraphicsA.DrawRectangle(myPen, Column1, Line6, W, H)
         For I = ColA To ColC
             GraphicsA.DrawLine(myPen, MR, Line6, MR, ML)
             MR = MR + CellWidth
         Next I
         For J1 = RowA To RowC
-            GraphicsA.DrawLine(myPen, Column1, MB, CInt(Column1 + Y), CInt(MB))
+            GraphicsA.DrawLine(myPen, Column1, MB, Column1 + W, MB)
             MB = MB + CellHeight
         Next J1
         myPen.Dispose()

@@ -238,21 +238,20 @@ Friend Class FormClassRefer
         H = FixHeight + (RowC - RowA + 1) * CellHeight
         W1 = L1 + W
         H1 = Top1 + H
-        ' Here Y walks the x positions of the column lines and X the y positions of the row lines.
-        Y = L1 + FixWidth
-        X = Top1 + FixHeight
+        X = L1 + FixWidth
+        Y = Top1 + FixHeight
         '項目表示部分
-        FillBox(L1, Top1, W1, X, HeaderBackColor)
+        FillBox(L1, Top1, W1, Y, HeaderBackColor)
         '枠線
         myPen = New System.Drawing.Pen(System.Drawing.ColorTranslator.FromOle(LineColor))
         GraphicsA.DrawRectangle(myPen, L1, Top1, W, H) '枠線印刷
         For C = ColA To ColC
-            GraphicsA.DrawLine(myPen, Y, Top1, Y, H1)
-            Y = Y + CellWidth
+            GraphicsA.DrawLine(myPen, X, Top1, X, H1)
+            X = X + CellWidth
         Next
         For R = RowA To RowC
-            GraphicsA.DrawLine(myPen, L1, X, W1, X)
-            X = X + CellHeight
+            GraphicsA.DrawLine(myPen, L1, Y, W1, Y)
+            Y = Y + CellHeight
         Next
         myPen.Dispose()
         '項目印刷
