@@ -664,7 +664,7 @@ End Sub
     Public Sub SetDataAll()
         Dim F1 As FormData
         Dim I As Integer
-        For I = 1 To 4
+        For I = 1 To NFormData
             F1 = FormDataA(I)
             If F1.LoadF Then
                 F1.RefreshForm()
@@ -674,7 +674,7 @@ End Sub
     End Sub
     Public Sub GetDataAll()
         Dim I As Integer
-        For I = 1 To 4
+        For I = 1 To NFormData
             Call GetData(I)
         Next
 

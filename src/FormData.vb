@@ -65,8 +65,8 @@ Friend Class FormData
                 ' exceed 57.
                 JN = 7 + NS
                 NoF = True
-                ColA(0) = 4 : ColA(1) = 6 : ColA(2) = 14 : ColA(3) = 20
-                ColA(4) = 4 : ColA(5) = 6 : ColA(6) = 4 : ColA(7) = 6
+                ColA(0) = 4 : ColA(1) = LSeki : ColA(2) = LName : ColA(3) = LFuri
+                ColA(4) = LSei : ColA(5) = LMark : ColA(6) = LAux : ColA(7) = 6
                 For I = 8 To JN : ColA(I) = 4 : Next I
                 Text = "生徒データ"
                 MESG = "学籍,生徒名,ふりがな,性別,成績,備考,新番"

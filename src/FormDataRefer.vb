@@ -37,7 +37,7 @@ Friend Class FormDataRefer
         ' not exceed 50.
         JN = 7 + NS
 
-        CW(0) = 4 : CW(1) = 6 : CW(2) = 14 : CW(3) = 20 : CW(4) = 4 : CW(5) = 6 : CW(6) = 4 : CW(7) = 6
+        CW(0) = 4 : CW(1) = LSeki : CW(2) = LName : CW(3) = LFuri : CW(4) = LSei : CW(5) = LMark : CW(6) = LAux : CW(7) = 6
         For I = 8 To JN
             CW(I) = 4
         Next

@@ -79,19 +79,19 @@ Friend Class FormMain
         Next
 
         '背景子画面生成
-        For I = 1 To 4
+        For I = 1 To NFormData
             FormDataA(I) = New FormData
             FormDataA(I).FormNo = I
         Next
 
         'コピー貼り付け用配列設定
         LData(0) = 4
-        LData(1) = 6
-        LData(2) = 14
-        LData(3) = 20
-        LData(4) = 4
-        LData(5) = 6
-        LData(6) = 4
+        LData(1) = LSeki
+        LData(2) = LName
+        LData(3) = LFuri
+        LData(4) = LSei
+        LData(5) = LMark
+        LData(6) = LAux
         LData(7) = 6
         A = "学籍,生徒名,ふりがな,性別,成績,備考"
         For I = 1 To 6
@@ -1045,7 +1045,7 @@ Friend Class FormMain
         Dim I As Integer
 
 
-        For I = 1 To 4
+        For I = 1 To NFormData
             If FormDataA(I).LoadF Then
                 FormDataA(I).Text1.Font = ScreenFont
                 FormDataA(I).DataGridView1.Font = ScreenFont
