@@ -87,12 +87,12 @@ Friend Class FormClassRefer
         '画面上の表示セル数（ＮＤ）の計算
         ColND = (Picture1.ClientRectangle.Width \ CharWidth - FixL) \ CellL
         If ColND < 1 Then ColND = 1
-        RowND = (Picture1.ClientRectangle.Height \ CharHeight - 2) \ 1
+        RowND = (Picture1.ClientRectangle.Height \ CharHeight - 2) \ CellH
         If RowND < 1 Then RowND = 1
         ' The bitmap holds one more column and row than ColND and RowND, because DisplayTable also
         ' draws the partly visible cell at ColC and RowC.
         Graphics1.Dispose() : Bitmap1.Dispose()
-        Bitmap1 = New Bitmap((11 + CellL * (ColND + 1)) * CharWidth + 5, (2 + 1 * (RowND + 1)) * CharHeight + 5)
+        Bitmap1 = New Bitmap((11 + CellL * (ColND + 1)) * CharWidth + 5, (FixH + CellH * (RowND + 1)) * CharHeight + 5)
         Graphics1 = Graphics.FromImage(Bitmap1)
         GraphicsA = Graphics1
         FillBox(0, 0, Bitmap1.Width, Bitmap1.Height, CellBackColor)
