@@ -108,7 +108,7 @@ Module Print
     ''' blocks across a page and PR rows down.
     ''' </summary>
     Private Sub PrintDataClass()
-        Dim NC As Integer
+        Dim NV As Integer
         Dim X, Y, JN1, XF, XS, nn, N0, N1, N2, N3, N4, JN0, PR As Integer
         Dim KP(MC), K, PE, PS As Integer
         Dim Text As String
@@ -235,9 +235,9 @@ Module Print
                                 Text = UStr(StudD(N0, JN1), JN0)
                             Case Else
                                 JN1 -= 7
-                                NC = SenD(N0, JN1)
-                                If NC > 0 Then
-                                    Text = UInt(NC, JN0)
+                                NV = SenD(N0, JN1)
+                                If NV > 0 Then
+                                    Text = UInt(NV, JN0)
                                 Else
                                     Text = Space(JN0)
                                 End If
