@@ -225,9 +225,7 @@ Module VBMy
     ''' minimized.
     ''' </summary>
     Public Sub ShowForm(ByRef Form1 As FormData)
-        Dim F As System.Windows.Forms.Form
-        F = Form1
-        With F
+        With Form1
             If .WindowState = System.Windows.Forms.FormWindowState.Minimized Then .WindowState = System.Windows.Forms.FormWindowState.Normal
             .Show()
             .Activate()
@@ -236,9 +234,7 @@ Module VBMy
     End Sub
 
     Public Sub ShowForm(ByRef Form1 As FormClassA)
-        Dim F As System.Windows.Forms.Form
-        F = Form1
-        With F
+        With Form1
             If .WindowState = System.Windows.Forms.FormWindowState.Minimized Then .WindowState = System.Windows.Forms.FormWindowState.Normal
             .Show()
             ' FormPat is activated before this form, so this form ends up in front.
@@ -248,9 +244,7 @@ Module VBMy
     End Sub
 
     Public Sub ShowForm(ByRef Form1 As FormClassB)
-        Dim F As System.Windows.Forms.Form
-        F = Form1
-        With F
+        With Form1
             If .WindowState = System.Windows.Forms.FormWindowState.Minimized Then .WindowState = System.Windows.Forms.FormWindowState.Normal
             .Show()
             .Activate()
@@ -273,7 +267,7 @@ Module VBMy
             .ShowReadOnly = False
             ' [ファイルの種類]に表示する選択肢を指定する
             .Filter = "クラス番ファイル(*.csd)|*.csd|すべてのファイル(*.*)|*.*"
-            ' stックされている最初の選択肢を選択する（1から始まる）
+            ' チェックされている最初の選択肢を選択する（1から始まる）
             .FilterIndex = 1
 
             .DefaultExt = ""
@@ -305,7 +299,7 @@ Module VBMy
             .OverwritePrompt = True
             ' [ファイルの種類]に表示する選択肢を指定する
             .Filter = "クラス番ファイル(*.csd)|*.csd|すべてのファイル(*.*)|*.*"
-            ' stックされている最初の選択肢を選択する（1から始まる）
+            ' チェックされている最初の選択肢を選択する（1から始まる）
             .FilterIndex = 1
 
             ' Adds .csd to a name typed without an extension. The open dialog leaves names as
