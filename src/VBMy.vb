@@ -329,10 +329,7 @@ Module VBMy
         Dim Prom As String
         If WriteF Then
             Prom = "データが変更されています。" + vbCrLf + "保存しますか？"
-            ' OkCancel (1) Or AbortRetryIgnore (2) gives 3, the Yes/No/Cancel button set the Case
-            ' branches below expect. Critical (16) Or Question (32) gives 48, the exclamation
-            ' icon.
-            Ans = MsgBox(Prom, MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, AppName)
+            Ans = MsgBox(Prom, MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Exclamation, AppName)
             Select Case Ans
                 ' On Yes, OkF turns False only when the save dialog is cancelled or the save fails.
                 Case MsgBoxResult.Yes ' 保存
