@@ -796,7 +796,7 @@ LOOPC:
     Public Sub SwapClassB(ByVal CX As Integer, ByVal CY As Integer)
         Dim I As Integer
         ' Only slots 1 to 50 are exchanged.
-        For I = 1 To 50
+        For I = 1 To MN
             Swap(StudI(CX, I), StudI(CY, I))
         Next I
         Swap(NB(CX), NB(CY))

@@ -66,7 +66,7 @@ Friend Class FormClassB
         ColN = NC
         ' 50 rows matches the class size cap checked in PopUpMenuStud and the row count in
         ' ClipData.
-        RowN = 50
+        RowN = MN
         ColP = 1
         RowP = 1
         ColA = 1
@@ -354,7 +354,7 @@ Friend Class FormClassB
             pumStudSwap.Enabled = False
             ' Inserting into an empty slot works only on the first free row and only while the
             ' class has fewer than 50 students.
-            If NB(C1) = 50 Or I1 > NB(C1) + 1 Then
+            If NB(C1) = MN Or I1 > NB(C1) + 1 Then
                 pumStudInsert.Enabled = False
                 pumStudMove.Enabled = False
             End If
@@ -680,7 +680,7 @@ Friend Class FormClassB
         Next C
         ST = ST & vbCrLf
         '
-        For NowB = 1 To 50
+        For NowB = 1 To MN
             ' VB Str gives a positive number a leading space. The output is tab-separated, with
             ' one header row of class names followed by 50 slot rows.
             ST = ST & Str(NowB)

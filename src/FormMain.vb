@@ -539,8 +539,8 @@ Friend Class FormMain
                             ' No class in the class table may hold more than 50 students before
                             ' the division table is built. Every class over the limit is listed in
                             ' one message.
-                            If 50 < CSN(0, I, 0) Then
-                                A = A & "クラス編成表において " & CName(I, 0) & " の人数が " & 50.ToString & " 人を超えています。" & vbCrLf
+                            If MN < CSN(0, I, 0) Then
+                                A = A & "クラス編成表において " & CName(I, 0) & " の人数が " & MN.ToString & " 人を超えています。" & vbCrLf
                             End If
                         Next
                         If Len(A) > 0 Then
