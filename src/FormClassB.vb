@@ -432,27 +432,25 @@ Friend Class FormClassB
     '
     Private Sub DrawFrame()  ' Draw a frame of main display
         Dim J1, I, W, H, MR, MB, ML As Integer
-        Dim Line6 As Integer = LineTop
-        Dim Column1 As Integer = LineLeft
         CellWidth = CellL * CharWidth
         CellHeight = CellH * CharHeight
         FixWidth = FixL * CharWidth
         FixHeight = FixH * CharHeight
         W = FixWidth + (ColC - ColA + 1) * CellWidth
         H = FixHeight + (RowC - RowA + 1) * CellHeight
-        ML = Line6 + H
-        MR = Column1 + FixWidth
-        MB = Line6 + FixHeight
-        FillBox(Column1, Line6, Column1 + W, Line6 + FixHeight, HeaderBackColor)
-        FillBox(Column1, Line6, Column1 + FixWidth, Line6 + H, HeaderBackColor)
+        ML = LineTop + H
+        MR = LineLeft + FixWidth
+        MB = LineTop + FixHeight
+        FillBox(LineLeft, LineTop, LineLeft + W, LineTop + FixHeight, HeaderBackColor)
+        FillBox(LineLeft, LineTop, LineLeft + FixWidth, LineTop + H, HeaderBackColor)
         myPen = New System.Drawing.Pen(System.Drawing.ColorTranslator.FromOle(LineColor))
-        GraphicsA.DrawRectangle(myPen, Column1, Line6, W, H)
+        GraphicsA.DrawRectangle(myPen, LineLeft, LineTop, W, H)
         For I = ColA To ColC
-            GraphicsA.DrawLine(myPen, MR, Line6, MR, ML)
+            GraphicsA.DrawLine(myPen, MR, LineTop, MR, ML)
             MR = MR + CellWidth
         Next I
         For J1 = RowA To RowC
-            GraphicsA.DrawLine(myPen, Column1, MB, Column1 + W, MB)
+            GraphicsA.DrawLine(myPen, LineLeft, MB, LineLeft + W, MB)
             MB = MB + CellHeight
         Next J1
         myPen.Dispose()
