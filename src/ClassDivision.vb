@@ -665,7 +665,7 @@ LOOPEND:
                         ' Keys below 7 are StudD columns and 7 is the pattern number; any other
                         ' key value is ignored.
                         If V < 7 Then '生徒データ
-                            ' Mod 10000 removes the pin flag.
+                            ' Mod FixBase removes the pin flag.
                             SS = StudD(StudI(CX, JX) Mod FixBase, SortUX(I))
                             TT = StudD(StudI(CX, IY) Mod FixBase, SortUX(I))
                             If SortV(I) = 0 Then '昇順
@@ -780,8 +780,8 @@ LOOPC:
 
     '固定⇔解除：＋１００００
     Public Sub FixStd(ByVal C As Integer, ByVal I As Integer)
-        ' Values of 10000 and above mark a pinned student, and Mod 10000 recovers the index, so
-        ' student numbers must stay below 10000.
+        ' Values of FixBase and above mark a pinned student, and Mod FixBase recovers the index, so
+        ' student numbers must stay below FixBase.
         If StudI(C, I) < FixBase Then
             StudI(C, I) = StudI(C, I) + FixBase '固定
         Else

@@ -530,8 +530,8 @@ Friend Class FormClassB
         Else
             BackColor = CellBackColor
         End If
-        ' A StudI value of 10000 or more marks a half-fixed student. The student index is the
-        ' value Mod 10000, and 0 means an empty slot.
+        ' A StudI value of FixBase or more marks a half-fixed student. The student index is the
+        ' value Mod FixBase, and 0 means an empty slot.
         If StudI(ColP, RowP) < FixBase Then
             ForeColor = CellForeColor
         Else
