@@ -662,9 +662,10 @@ LOOPEND:
                 For IY = IX + 1 To NB(CX)
                     For I = 1 To NU
                         V = SortUX(I)
-                        ' Keys below 7 are StudD columns and 7 is the pattern number; any other
-                        ' key value is ignored.
-                        If V < 7 Then '生徒データ
+                        ' Keys below 7 are StudD columns, compared as text, but 成績 compares the
+                        ' marks by value (StudAve) and 7 the pattern number; any other key value is
+                        ' ignored.
+                        If V < 7 And V <> pMark Then '生徒データ
                             ' Mod FixBase removes the pin flag.
                             SS = StudD(StudI(CX, JX) Mod FixBase, SortUX(I))
                             TT = StudD(StudI(CX, IY) Mod FixBase, SortUX(I))
@@ -683,9 +684,10 @@ LOOPEND:
                                     GoTo LOOPC
                                 End If
                             End If
-                        ElseIf V = 7 Then      'パターン番号
+                        ElseIf V = 7 Or V = pMark Then      'パターン番号、成績
                             W = StudPat(StudI(CX, JX) Mod FixBase)
                             U = StudPat(StudI(CX, IY) Mod FixBase)
+                            If V = pMark Then W = StudAve(StudI(CX, JX) Mod FixBase) : U = StudAve(StudI(CX, IY) Mod FixBase)
                             If SortV(I) = 0 Then '昇順
                                 If W < U Then
                                     GoTo LOOPC

@@ -147,7 +147,7 @@ Public Class ClassBTests
             End Sub)
     End Sub
 
-    <Fact> Sub SortByKanaAndBadKanaGoesToTheHead()
+    <Fact> Sub SortByKanaWithBadKanaAtTheHeadAndByMarkValue()
         MakeClassB()
         Dim Bad As Integer
         Run(Sub()
@@ -157,6 +157,28 @@ Public Class ClassBTests
         Run(Sub() Choose(Main.mnuSortStudent), Sub(F) CType(F, FormSortCond).btnOK.PerformClick(), Press(DialogResult.OK))
         Assert.Contains("先頭", Messages(0))
         Run(Sub() Assert.Equal(Bad, StudI(2, 1) Mod 10000))
+        ' 成績 降順 compares the marks by value, and a blank goes last.
+        Dim Marks() As String = {"43", "", "100", "9.5"}
+        Run(Sub()
+                For I = 1 To 4
+                    StudD(StudI(1, I) Mod 10000, pMark) = Marks(I - 1)
+                Next
+                CalcData()
+            End Sub)
+        Run(Sub() Choose(Main.mnuSortStudent), Sub(F)
+                                                   Dim S As FormSortCond = F
+                                                   S.btnDelete.PerformClick()
+                                                   S.List1.SelectedIndex = 4
+                                                   S.btnInsert.PerformClick()
+                                                   S.optSortDown1.Checked = True
+                                                   S.btnOK.PerformClick()
+                                               End Sub)
+        Dim Sorted() As String = {"100", "43", "9.5", ""}
+        Run(Sub()
+                For I = 1 To 4
+                    Assert.Equal(Sorted(I - 1), StudD(StudI(1, I) Mod 10000, pMark))
+                Next
+            End Sub)
     End Sub
 
     <Fact> Sub RenumberIsOffInTheTrial()
